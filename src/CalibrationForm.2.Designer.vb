@@ -1,0 +1,73 @@
+Namespace PLCAP
+Partial Class CalibrationForm
+    Inherits PLCForm
+
+    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents ImageList1 As ImageList
+    Friend WithEvents TableLayoutPanel26 As TableLayoutPanel
+    Friend WithEvents PlcButton56 As PLCButton
+    Friend WithEvents X_R As PLCButton
+    Friend WithEvents Y_F As PLCButton
+    Friend WithEvents Z_R As PLCButton
+    Friend WithEvents X_F As PLCButton
+    Friend WithEvents Z_F As PLCButton
+    Friend WithEvents Y_R As PLCButton
+    Friend WithEvents C_F As PLCButton
+    Friend WithEvents A_R As PLCButton
+    Friend WithEvents C_R As PLCButton
+    Friend WithEvents A_F As PLCButton
+    Friend WithEvents SaveScene As MyButton
+    Friend WithEvents OpenScene As MyButton
+    Friend WithEvents NewPos As MyButton
+    Friend WithEvents CollectionData As MyButton
+    Friend WithEvents CameraCalibration As MyButton
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents TableLayoutPanel18 As TableLayoutPanel
+    Friend WithEvents Label2 As Label
+    Friend WithEvents PlcNumShow1 As PLCNumShow
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents PlcNumShow7 As PLCNumShow
+    Friend WithEvents PlcNumShow6 As PLCNumShow
+    Friend WithEvents PlcNumShow5 As PLCNumShow
+    Friend WithEvents PlcNumShow2 As PLCNumShow
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents CurrentScene As ToolStripStatusLabel
+    Friend WithEvents CalibrationStop As MyButton
+    Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Accuracy As ToolStripStatusLabel
+    Friend WithEvents MyTextBox2 As MyNumericUpDown
+    Friend WithEvents MyTextBox1 As MyNumericUpDown
+    Friend WithEvents TreeView1 As TreeView
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents 修改ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImageList2 As ImageList
+    Friend WithEvents Vel As MyNumericUpDown
+    Friend WithEvents Acc As MyNumericUpDown
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents TabPage3 As TabPage
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Delay As MyNumericUpDown
+    Friend WithEvents Label5 As Label
+    Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label34 As Label
+    Friend WithEvents AxisA_Min As MyNumericUpDown
+    Friend WithEvents AxisA_Max As MyNumericUpDown
+End Class
+End Namespace
