@@ -424,7 +424,7 @@ Partial Module Module1
     End Enum
 
     ''' <summary>
-    ''' The levels run from 0 to 5 in declaration order. calritix holds 4, between 管理员 and 厂商, which
+    ''' The levels run from 0 to 5 in declaration order. 景泰 holds 4, between 管理员 and 厂商, which
     ''' keeps 厂商 at 5.
     ''' </summary>
     Enum _User As Byte
@@ -440,7 +440,7 @@ Partial Module Module1
         ''' <summary>管理员
         ''' </summary>
         管理员 = 3
-        calritix = 4
+        景泰 = 4
 
         ''' <summary>厂商
         ''' </summary>
