@@ -39,10 +39,14 @@ Partial Public Class CalibrationForm
         Me.AltimeterInput = AltimeterInput
         CamID = CamNum
         C_NdividualImage1.TextStr = CamNum.ToString()
+        ' The calibration jobs (.3.vb) read the same values under their own names.
+        wOtJvy2MWH = ID : kZBJ7wFCcp = CamNum : qxcJU6XlcE = AltimeterInput
+        pwqJJpTyVR = AxisX : frqJselehj = AxisY : ftXJQXKXSC = AxisZ : u41JYYxejN = AxisC : qPBJruuSmt = AxisA
         ' Each form instance creates its own CoreMotion and EventControl on the shared Wmx3Lib.
         ' They are released when the form closes.
         cam = New CoreMotion(Wmx_ControlerBase.Wmx3Lib)
         MEC = New EventControl(Wmx_ControlerBase.Wmx3Lib)
+        TsQJuOsJRg = cam : T2EJbxyMsN = MEC
         ' Read and write addresses are both set to the axis number, so each field shows and drives
         ' the same axis it was built for.
         X_F.RAddr = AxisX.Num
@@ -62,14 +66,14 @@ Partial Public Class CalibrationForm
 
 
     End Sub
-    Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         cam?.Dispose()
         MEC?.Dispose()
     End Sub
 #End Region
 
 #Region "其他"
-    Private Sub CalibrationForm_Load(sender As Object, e As EventArgs)
+    Private Sub CalibrationForm_Load(sender As Object, e As EventArgs) Handles Me.Load
     End Sub
 #End Region
 
@@ -92,7 +96,7 @@ Partial Public Class CalibrationForm
                 Dim treeNode = New TreeNode($"{Wmx_ControlerBase.OutSide}", 0, 0)
                 TreeView1.Nodes.Add(treeNode)
             End If
-            TreeView1.Nodes(0).Nodes.Add($"Insert", $"X: {Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}", 1, 1)
+            TreeView1.Nodes(0).Nodes.Add($"Insert", $"X:{Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}", 1, 1)
             ' Any change to the point list clears isSave.
             isSave = False
             TabControl2.SelectedIndex = 0
@@ -133,10 +137,7 @@ Partial Public Class CalibrationForm
                         Vel.Value = reader.ReadInt32
                         Acc.Value = reader.ReadInt32
                         AxisA_Min.Value = reader.ReadInt32
-                        ' Both AxisA_Min slots are read into the same control, so the second
-                        ' stored value is the one kept. Both reads are still needed to stay
-                        ' aligned with the header.
-                        AxisA_Min.Value = reader.ReadInt32
+                        AxisA_Max.Value = reader.ReadInt32
                         DotCount.Value = reader.ReadInt32
 
                         ' Skip the six reserved words so the reader lands on the first point.
@@ -158,12 +159,12 @@ Partial Public Class CalibrationForm
                                         Case 2
                                             data.Z = reader.ReadDouble
                                         Case 3
-                                            data.A = reader.ReadDouble
-                                        Case Else
                                             data.C = reader.ReadDouble
+                                        Case Else
+                                            data.A = reader.ReadDouble
                                     End Select
                                 Next
-                                TreeView2.Nodes(0).Nodes.Add($"Insert", $"X: {Format(data.X, 6)} Y:{Format(data.Y, 6)} Z:{Format(data.Z, 6)} C:{Format(data.C, 6)} A:{Format(data.A, 6)}", 1, 1)
+                                TreeView2.Nodes(0).Nodes.Add($"Insert", $"X:{Format(data.X, 6)} Y:{Format(data.Y, 6)} Z:{Format(data.Z, 6)} C:{Format(data.C, 6)} A:{Format(data.A, 6)}", 1, 1)
                             Next
                         End If
                         If OutFilecount > 0 Then
@@ -181,12 +182,12 @@ Partial Public Class CalibrationForm
                                         Case 2
                                             data.Z = reader.ReadDouble
                                         Case 3
-                                            data.A = reader.ReadDouble
-                                        Case Else
                                             data.C = reader.ReadDouble
+                                        Case Else
+                                            data.A = reader.ReadDouble
                                     End Select
                                 Next
-                                TreeView1.Nodes(0).Nodes.Add($"Insert", $"X: {Format(data.X, 6)} Y:{Format(data.Y, 6)} Z:{Format(data.Z, 6)} C:{Format(data.C, 6)} A:{Format(data.A, 6)}", 1, 1)
+                                TreeView1.Nodes(0).Nodes.Add($"Insert", $"X:{Format(data.X, 6)} Y:{Format(data.Y, 6)} Z:{Format(data.Z, 6)} C:{Format(data.C, 6)} A:{Format(data.A, 6)}", 1, 1)
                             Next
                             isSave = False
 
@@ -235,7 +236,7 @@ Partial Public Class CalibrationForm
                     stream = New System.IO.BufferedStream(fileStream)
                     writer = New BinaryWriter(stream)
                     ' Header layout, all Int32: altimeter point count, calibration point count,
-                    ' Delay, Vel, Acc, two AxisA_Min slots, DotCount, then six zero words.
+                    ' Delay, Vel, Acc, AxisA_Min, AxisA_Max, DotCount, then six zero words.
                     ' OpenScene reads these fourteen values in the same order, so a change here
                     ' must be mirrored there.
                     writer.Write(CType(TreeView2.Nodes(0).Nodes.Count, Int32))
@@ -244,7 +245,7 @@ Partial Public Class CalibrationForm
                     writer.Write(Convert.ToInt32(Vel.Value))
                     writer.Write(Convert.ToInt32(Acc.Value))
                     writer.Write(Convert.ToInt32(AxisA_Min.Value))
-                    writer.Write(Convert.ToInt32(AxisA_Min.Value))
+                    writer.Write(Convert.ToInt32(AxisA_Max.Value))
                     writer.Write(Convert.ToInt32(DotCount.Value))
                     ' The six reserved zero words pad the header to 14 Int32, or 56 bytes, and the
                     ' points start right after them.
@@ -322,7 +323,7 @@ Partial Public Class CalibrationForm
         ObjectSizeCheck(True)
         ret = task2.Result
         If ret Then
-            TreeView2.Nodes(0).Nodes.Add($"Insert", $"X: {Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}", 1, 1)
+            TreeView2.Nodes(0).Nodes.Add($"Insert", $"X:{Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}", 1, 1)
             MsgBox($"测高成功")
         Else
 
@@ -338,14 +339,14 @@ Partial Public Class CalibrationForm
 
 #Region "标定数据管理"
     Private Sub 修改ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 修改ToolStripMenuItem.Click
-        If PlcEnabled() AndAlso TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedImageKey.StartsWith($"Insert") Then
+        If PlcEnabled() AndAlso TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedNode.Name.StartsWith($"Insert") Then
             Dim Ret As New MsgBoxResult
             Ret = MsgBox($"确认修改标定数据？", MsgBoxStyle.OkCancel)
             If Ret = MsgBoxResult.Ok Then
                 ' The selected node's Index is applied to the children of the first root. The
                 ' stored text is replaced with the live axis positions in the same X Y Z C A
                 ' layout used everywhere else.
-                TreeView1.Nodes(0).Nodes(TreeView1.SelectedNode.Index).Text = $"X: {Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}"
+                TreeView1.Nodes(0).Nodes(TreeView1.SelectedNode.Index).Text = $"X:{Format(AxisX.Position, 6)} Y:{Format(AxisY.Position, 6)} Z:{Format(AxisZ.Position, 6)} C:{Format(AxisC.Position, 6)} A:{Format(AxisA.Position, 6)}"
                 isSave = False
             End If
         Else
@@ -356,7 +357,7 @@ Partial Public Class CalibrationForm
 
     Private Sub 移动到ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 移动到ToolStripMenuItem.Click
         If Not PlcEnabled() Then Exit Sub
-        If TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedImageKey.StartsWith($"Insert") Then
+        If TreeView1.SelectedNode IsNot Nothing AndAlso TreeView1.SelectedNode.Name.StartsWith($"Insert") Then
             Dim index = TreeView1.SelectedNode.Index
             Dim Data As New PositionArray
             Dim Insert = TreeView1.SelectedNode.Text
@@ -364,8 +365,8 @@ Partial Public Class CalibrationForm
             Data.X = CType(ArrayIns(0).Remove(0, 2), Double)
             Data.Y = CType(ArrayIns(1).Remove(0, 2), Double)
             Data.Z = CType(ArrayIns(2).Remove(0, 2), Double)
-            Data.A = CType(ArrayIns(3).Remove(0, 2), Double)
-            Data.C = CType(ArrayIns(4).Remove(0, 2), Double)
+            Data.C = CType(ArrayIns(3).Remove(0, 2), Double)
+            Data.A = CType(ArrayIns(4).Remove(0, 2), Double)
             ' Speed and acceleration come from the Vel and Acc controls as they are now. They
             ' match the saved file only if it was loaded into them.
             Line5(AxisX, AxisY, AxisZ, AxisC, AxisA, Data.X, Data.Y, Data.Z,

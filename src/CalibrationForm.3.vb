@@ -23,6 +23,7 @@ Partial Public Class CalibrationForm
     Private ftXJQXKXSC As Wmx_Axis 'CaliZ
     Private u41JYYxejN As Wmx_Axis 'CaliC
     Private qPBJruuSmt As Wmx_Axis 'CaliA
+    Private T2EJbxyMsN As EventControl, qxcJU6XlcE As Wmx_X, kZBJ7wFCcp As Integer
 
     Private cNtJ1kLH8J As Task(Of Boolean)
     Private TcFJEJxrSj As Task(Of Boolean)
@@ -118,7 +119,7 @@ Partial Public Class CalibrationForm
         ' Returns False without moving when the PLC flag is off, the servo is off or the axis is
         ' not CommandReady. These checks come before the velocity check, so Vel 0 with the servo
         ' off returns False and does not throw.
-        If PLC.cl7DytBqgo = False Or Axis.Servo_On = False Then
+        If PLC.PLCRun = False Or Axis.Servo_On = False Then
             Return False
         End If
 
@@ -168,7 +169,7 @@ Partial Public Class CalibrationForm
 
         ' True means a command was issued. The StartPos or StartMov result goes only to
         ' ErrProcess, and a Posi_Mode outside the two cases also reaches here.
-        Axis.lq9tdNd9hn = True
+        Axis.CmdRun = True
         Return True
     End Function
 
@@ -252,11 +253,11 @@ Partial Public Class CalibrationForm
         rslt = TsQJuOsJRg.Motion.StartLinearIntplPos(param)
         Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.CoreMotion, "", rslt, False, "", "")
 
-        Axis1.lq9tdNd9hn = True
-        Axis2.lq9tdNd9hn = True
-        Axis3.lq9tdNd9hn = True
-        Axis4.lq9tdNd9hn = True
-        Axis5.lq9tdNd9hn = True
+        Axis1.CmdRun = True
+        Axis2.CmdRun = True
+        Axis3.CmdRun = True
+        Axis4.CmdRun = True
+        Axis5.CmdRun = True
         Return True
     End Function
 

@@ -48,7 +48,6 @@ Partial Public Class CalibrationForm
     Private ScanCount As Integer
 
     Private listent As System.Threading.Tasks.Task(Of Boolean)
-    Private calibrationTask As System.Threading.Tasks.Task(Of Boolean)
     Private altimeterTask As System.Threading.Tasks.Task(Of Boolean)
 #End Region
 
@@ -64,11 +63,9 @@ Partial Public Class CalibrationForm
         ' These lines use controls that only exist after InitializeComponent has run. Moved above
         ' that call, they would throw NullReferenceException.
         Me.Photo_Process.Text = "相机只存一张图"
-        ' These starting values are set every time the form is built, so they override whatever
-        ' the designer stored for these controls.
-        Me.MyTextBox1.Value = "0.03"
-        Me.MyTextBox2.Value = "0.01"
-        Me.AltimeterDown.Value = "0"
+        ' This starting value is set every time the form is built, so it overrides whatever
+        ' the designer stored for this control.
+        Me.AltimeterDown.Value = "1"
     End Sub
 
     'Form overrides dispose to clean up the component list.
