@@ -1407,7 +1407,7 @@ Partial Public Class PLCNumInput1
                         If valueTmp <> Value Then
                             PlcController.AddLog(PlcController.LoginName & ResourceStringTable.IdLookup.L3hoFlcqP6(45454) & Name & ResourceStringTable.IdLookup.L3hoFlcqP6(20120) & ShowText & ResourceStringTable.IdLookup.L3hoFlcqP6(45474) & Addr & ResourceStringTable.IdLookup.L3hoFlcqP6(20120) & Module1.Format(valueTmp, DecimalPlaces) & ResourceStringTable.IdLookup.L3hoFlcqP6(31950) & Module1.Format(Value, DecimalPlaces))
                         End If
-                        PlcController.SaveBase.Write(Addr, Save_Type.Bit, Value <> 0)
+                        PlcController.SaveBase.Write(SaveBase.MaxMin_No + Addr * 8, Value)
                     Else
                         ' The step is in the units of the stored Double. With MyMaxDifferent 0.2
                         ' and a stored 1.0, entries from 0.8 to 1.2 are accepted.
@@ -1415,7 +1415,7 @@ Partial Public Class PLCNumInput1
                             If valueTmp <> Value Then
                                 PlcController.AddLog(PlcController.LoginName & ResourceStringTable.IdLookup.L3hoFlcqP6(45454) & Name & ResourceStringTable.IdLookup.L3hoFlcqP6(20120) & ShowText & ResourceStringTable.IdLookup.L3hoFlcqP6(45474) & Addr & ResourceStringTable.IdLookup.L3hoFlcqP6(20120) & Module1.Format(valueTmp, DecimalPlaces) & ResourceStringTable.IdLookup.L3hoFlcqP6(31950) & Module1.Format(Value, DecimalPlaces))
                             End If
-                            PlcController.SaveBase.Write(Addr, Save_Type.Bit, Value <> 0)
+                            PlcController.SaveBase.Write(SaveBase.MaxMin_No + Addr * 8, Value)
                         Else
                             ' The reset uses valueTmp, the reading taken at the start of this
                             ' call, not a fresh read.
