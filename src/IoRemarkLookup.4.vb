@@ -20,7 +20,7 @@ Partial Public Class IoRemarkLookup
                     ' Blocking on Result waits for the query on the calling thread. When several
                     ' rows share this type and address, the lowest ID among the returned rows
                     ' wins.
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.X, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.X.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         ' Only the English setting reads R_EN; every other system language falls
                         ' back to the Chinese text.
@@ -35,7 +35,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.Y
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.Y, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.Y.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -47,7 +47,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.R
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.R, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.R.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -59,7 +59,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.HR
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.HR, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.HR.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -71,7 +71,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.S
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.S, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.S.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -83,7 +83,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.L
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.L, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.L.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -95,7 +95,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.DT
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.DT, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.DT.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -107,7 +107,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Bit_Type.LW
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.LW, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.LW.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -121,7 +121,7 @@ Partial Public Class IoRemarkLookup
                 Case Bit_Type.T, Bit_Type.TE, Bit_Type.TS
                     ' T, TE and TS share one description, which is stored only under type T, so
                     ' rows saved as TE or TS are never found.
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.T, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.T.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文
@@ -135,7 +135,7 @@ Partial Public Class IoRemarkLookup
                 Case Bit_Type.CT, Bit_Type.CE, Bit_Type.CS
                     ' CT, CE and CS share one description, which is stored only under type CT, so
                     ' rows saved as CE or CS are never found.
-                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.CT, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
+                    row_list = _repository.GetListAsync(Of Io_row)(Function(m) m.Addr = Addr AndAlso m.Type = Module1.Bit_Type.CT.ToString, 0, 50, False, Nothing).Result.Item1.OrderBy(Function(m) m.ID).ToList
                     If row_list.Count > 0 Then
                         Select Case Language.SysLanguage
                             Case Language.LanguageEnum.英文

@@ -99,9 +99,9 @@ Partial Public Class IoRemarkLookup
                         End Select
                     Else : Return ""
                     End If
-                ' Counter variants likewise share the rows stored under type "C".
+                ' Counter variants likewise share the rows stored under type "CT".
                 Case Bit_Type.CT, Bit_Type.CS, Bit_Type.CE
-                    listt = _repository.GetListAsync(Of Io_row)(Function(a) a.Addr = Addr AndAlso a.Type = "C", 0, 50, False, Nothing).Result.Item1.OrderBy(Function(b) b.Addr).ToList
+                    listt = _repository.GetListAsync(Of Io_row)(Function(a) a.Addr = Addr AndAlso a.Type = "CT", 0, 50, False, Nothing).Result.Item1.OrderBy(Function(b) b.Addr).ToList
                     If listt.Count > 0 Then
                         Select Case SysLanguage
                             Case LanguageEnum.英文 : Return listt(0).E_EN

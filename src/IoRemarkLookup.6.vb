@@ -22,7 +22,7 @@ Partial Public Class IoRemarkLookup
                     ' synchronously, and a failed query reaches the Catch below as an
                     ' AggregateException. Rows are ordered by Bit and only the first is used, so
                     ' the remark of the lowest bit at this address stands for the whole word.
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WX", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "X", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         ' English is used only when the system language is 英文; every other setting
                         ' falls back to the Chinese remark.
@@ -40,7 +40,7 @@ Partial Public Class IoRemarkLookup
                 Case Data_Type.OutputWord
                     ' Same lookup as InputWord with only the type code changed; the following word
                     ' cases repeat it with WR, WHR, WS, WL, DT and LW.
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WY", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "Y", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -53,7 +53,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Data_Type.InternalRelayWord
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WR", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "R", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -66,7 +66,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Data_Type.HoldingRegisterWord
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WHR", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "HR", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -79,7 +79,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Data_Type.SystemWord
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WS", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "S", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -92,7 +92,7 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
                 Case Data_Type.LinkRelayWord
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "WL", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "L", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -132,10 +132,10 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
 
-                ' Set value and elapsed value share the T_EV entries, so both give the same remark
+                ' Set value and elapsed value share the T entries, so both give the same remark
                 ' for one timer number.
                 Case Data_Type.TimerSetValue, Data_Type.TimerElapsedValue
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "T_EV", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "T", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 
@@ -148,9 +148,9 @@ Partial Public Class IoRemarkLookup
                         Return ""
                     End If
 
-                ' Counters likewise share the C_EV entries for set and elapsed values.
+                ' Counters likewise share the CT entries for set and elapsed values.
                 Case Data_Type.CounterSetValue, Data_Type.CounterElapsedValue
-                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "C_EV", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
+                    Dim rows = _repository.GetListAsync(Of Io_row)(Function(c) c.Addr = Addr AndAlso c.Type = "CT", 0, 50).Result.Item1.OrderBy(Function(c) c.Bit).ToList
                     If rows.Count > 0 Then
                         Select Case Language.SysLanguage
 

@@ -24,7 +24,7 @@ Partial Public Class PLCNumInput1
                             ' several rows share this address and type code, only the first in the
                             ' returned list is changed. OrderBy on equal Addr values keeps their
                             ' returned order, so the other rows keep their old text.
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "0", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.X.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             ' An empty result means no row exists yet for this address and type,
                             ' so the else branch adds one instead of updating.
                             If Result.Count > 0 Then
@@ -32,130 +32,130 @@ Partial Public Class PLCNumInput1
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.X.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.X.ToString, "", Remarks, "", Explain)
                             End If
 
                         ' This branch writes the Chinese remark and explanation columns for every
                         ' language that is not English.
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "0", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.X.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.X.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
                 Case Data_Type.OutputWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "2", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.Y.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "2", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.Y.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Data_Type.InternalRelayWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "8", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.R.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "8", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.R.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Data_Type.HoldingRegisterWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "9", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.HR.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "9", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.HR.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Data_Type.SystemWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "10", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.S.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "10", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.S.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Data_Type.LinkRelayWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "17", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.L.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = "17", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Addr AndAlso p.Type = Bit_Type.L.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Data_Type.DataRegister
@@ -165,96 +165,96 @@ Partial Public Class PLCNumInput1
                             ' address of 12.7 is matched and stored as 12, and -1.5 as -2. Only
                             ' the last four device groups round the address. The six groups above
                             ' compare Addr unchanged, in both the lookup and the add.
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "18", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.DT.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.DT.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Int(Addr), Bit_Type.DT.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "18", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.DT.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.DT.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Int(Addr), Bit_Type.DT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
-                ' Link register words use code "19" and the LW type name; the pattern is otherwise
+                ' Link register words use the LW type code; the pattern is otherwise
                 ' the same as for data registers.
                 Case Data_Type.LinkRegisterWord
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "19", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.LW.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.LW.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Int(Addr), Bit_Type.LW.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "19", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.LW.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.LW.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Int(Addr), Bit_Type.LW.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
-                ' Timer elapsed value, set value and T_SV1 share type code "20" and the T type
-                ' name. One row per address therefore serves all three, and a save from any of
+                ' Timer elapsed value, set value and T_SV1 share the T type
+                ' code. One row per address therefore serves all three, and a save from any of
                 ' them overwrites the same remark.
                 Case Data_Type.TimerElapsedValue, Data_Type.TimerSetValue, Data_Type.T_SV1
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "20", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.T.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.T.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Int(Addr), Bit_Type.T.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "20", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.T.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.T.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Int(Addr), Bit_Type.T.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
-                ' Counter elapsed and set values share type code "22" and the CT type name, so
+                ' Counter elapsed and set values share the CT type code, so
                 ' both edit the same row per address.
                 Case Data_Type.CounterElapsedValue, Data_Type.CounterSetValue
                     Select Case Language.SysLanguage
                         Case Language.LanguageEnum.英文
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "22", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.CT.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.CT.ToString, "", Remarks, Explain, "")
+                                io_db.Add(Int(Addr), Bit_Type.CT.ToString, "", Remarks, "", Explain)
                             End If
 
                         Case Else
-                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = "22", 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
+                            Dim Result = io_db._repository.GetListAsync(Of Io_row)(Function(p) p.Addr = Int(Addr) AndAlso p.Type = Bit_Type.CT.ToString, 0, 50).Result.Item1.OrderBy(Function(p) p.Addr).ToList()
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
                                 io_db._repository.UpdateAsync(Result.Item(0))
                             Else
-                                io_db.Add(Int(Addr), Bit_Type.CT.ToString, Remarks, Explain, "", "")
+                                io_db.Add(Int(Addr), Bit_Type.CT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
             End Select
