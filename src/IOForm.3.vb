@@ -14,9 +14,9 @@ Partial Public Class IOForm
     End Sub
 
     Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged
-        ' Row 0 keeps the bit address for each ComboBox2 entry. SelectedIndex must not be -1, or
+        ' Row 0 keeps the bit address for each ComboBox1 entry. SelectedIndex must not be -1, or
         ' the array index throws.
-        NumSave(0, ComboBox2.SelectedIndex) = CInt(NumericUpDown1.Value)
+        NumSave(0, ComboBox1.SelectedIndex) = CInt(NumericUpDown1.Value)
         ' Setting Value raises ValueChanged, not Scroll, so this does not loop back into the
         ' scroll handler. It throws if the number lies outside the bar's range.
         VScrollBar1.Value = CInt(NumericUpDown1.Value)
@@ -30,7 +30,7 @@ Partial Public Class IOForm
     End Sub
 
     Private Sub NumericUpDown3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown3.ValueChanged
-        ' The timer/counter row is keyed by ComboBox3, while rows 0 and 1 share ComboBox2.
+        ' Each row is keyed by its own view's combo box: ComboBox1, ComboBox2, ComboBox3.
         NumSave(2, ComboBox3.SelectedIndex) = CInt(NumericUpDown3.Value)
         VScrollBar3.Value = CInt(NumericUpDown3.Value)
         If Timer1.Enabled Then Call TC_Updata()

@@ -7,10 +7,10 @@ Partial Class IOForm
 
     Private BitLamp() As PLCLamp1 = New PLCLamp1(15) {}
     Private TC_() As PLCLamp1 = New PLCLamp1(15) {}
-    Private TCS_Lamp() As PLCNumInput = New PLCNumInput(15) {}
-    Private TCE_Lamp() As PLCNumInput = New PLCNumInput(15) {}
+    Private TCS_Lamp() As PLCNumInput1 = New PLCNumInput1(15) {}
+    Private TCE_Lamp() As PLCNumInput1 = New PLCNumInput1(15) {}
     Private DT_() As Label = New Label(15) {}
-    Private DT_Lamp() As PLCNumInput = New PLCNumInput(15) {}
+    Private DT_Lamp() As PLCNumInput1 = New PLCNumInput1(15) {}
     Private Bit_Remarks(15) As Label
     Private TC_Remarks(15) As Label
     Private DT_Remarks(15) As Label

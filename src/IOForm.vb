@@ -35,7 +35,7 @@ Partial Public Class IOForm
     Friend WithEvents TurnDistance_pls As Label
 
 
-    Private Sub IOForm_Load(sender As Object, e As EventArgs)
+    Private Sub IOForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not DesignMode Then
             ' Close does not return early, so the rest of this block still runs after it.
             If Not PLCRun Then Close()
@@ -86,7 +86,7 @@ Partial Public Class IOForm
                     DT_(i) = New Label() With {.AutoSize = True, .Text = "D8" & Format(i, "000"), .BackColor = Color.Black, .ForeColor = Color.White, .TextAlign = ContentAlignment.MiddleLeft, .BorderStyle = BorderStyle.Fixed3D, .Dock = DockStyle.Fill}
                     TableLayoutPanel9.Controls.Add(DT_(i), 0, (i + 1))
                     ' MinNum and MaxNum are the signed 16-bit range, matching DTType S.
-                    DT_Lamp(i) = New PLCNumInput() With {.Addr = i, .Type = Data_Type.InputWord, .DecimalPlaces = 0, .DTType = DT_Type.S, .ShowMode = ShowModeEnum.十进制, .Manual = False, .MaxNum = 32767, .MinNum = -32768, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(70, 23)}
+                    DT_Lamp(i) = New PLCNumInput1() With {.Addr = i, .Type = Data_Type.InputWord, .DecimalPlaces = 0, .DTType = DT_Type.S, .ShowMode = ShowModeEnum.十进制, .Manual = False, .MaxNum = 32767, .MinNum = -32768, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(70, 23)}
                     TableLayoutPanel9.Controls.Add(DT_Lamp(i), 1, (i + 1))
                     DT_Remarks(i) = New Label() With {
                      .AutoSize = True,
@@ -103,9 +103,9 @@ Partial Public Class IOForm
                     TableLayoutPanel7.Controls.Add(TC_(i), 0, (i + 1))
                     ' MaxNum 4294967295 is the largest unsigned 32-bit value, and the timer set
                     ' and elapsed values cannot go below 0.
-                    TCS_Lamp(i) = New PLCNumInput() With {.Addr = i, .Type = Data_Type.TimerSetValue, .DecimalPlaces = 0, .Manual = False, .MaxNum = 4294967295, .MinNum = 0, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(60, 23)}
+                    TCS_Lamp(i) = New PLCNumInput1() With {.Addr = i, .Type = Data_Type.TimerSetValue, .DecimalPlaces = 0, .Manual = False, .MaxNum = 4294967295, .MinNum = 0, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(60, 23)}
                     TableLayoutPanel7.Controls.Add(TCS_Lamp(i), 1, (i + 1))
-                    TCE_Lamp(i) = New PLCNumInput() With {.Addr = i, .Type = Data_Type.TimerElapsedValue, .DecimalPlaces = 0, .Manual = False, .MaxNum = 4294967295, .MinNum = 0, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(60, 23)}
+                    TCE_Lamp(i) = New PLCNumInput1() With {.Addr = i, .Type = Data_Type.TimerElapsedValue, .DecimalPlaces = 0, .Manual = False, .MaxNum = 4294967295, .MinNum = 0, .UserNum = _User.景泰, .Dock = DockStyle.Fill, .Size = New Size(60, 23)}
                     TableLayoutPanel7.Controls.Add(TCE_Lamp(i), 2, (i + 1))
 
                     TC_Remarks(i) = New Label() With {

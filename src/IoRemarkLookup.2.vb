@@ -33,11 +33,9 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                ' Remarks and Explain go in the fourth and fifth positions here
-                                ' but in the third and fourth in the non-English branch, so these
-                                ' positions must follow Add's parameter list; the other positions
-                                ' get empty strings.
-                                Add(Addr, Bit_Type.X.ToString, "", Remarks, Explain, "")
+                                ' Remarks and Explain go into the R_EN and E_EN positions of
+                                ' Add's parameter list; the other positions get empty strings.
+                                Add(Addr, Bit_Type.X.ToString, "", Remarks, "", Explain)
                             End If
                         ' Every language other than English, not only Chinese, writes the CN
                         ' columns.
@@ -47,7 +45,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.X.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.Y
@@ -59,7 +57,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -67,7 +65,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case Bit_Type.R
@@ -79,7 +77,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -87,7 +85,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.HR
@@ -99,7 +97,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -107,7 +105,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.S
@@ -119,7 +117,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -127,7 +125,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.L
@@ -139,7 +137,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -147,7 +145,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.DT
@@ -159,7 +157,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.DT.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.DT.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -167,7 +165,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.DT.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.DT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 Case bit_Type.LW
@@ -179,7 +177,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.LW.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.LW.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -187,7 +185,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.LW.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.LW.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 ' TS and TE share the row of T: all three are looked up and stored under "T", so
@@ -205,7 +203,7 @@ Partial Public Class IoRemarkLookup
                                 ' The new row is stored as T, not as the Type passed in, so the
                                 ' lookup above finds it on the next save whichever of T, TS or TE
                                 ' was given.
-                                Add(Addr, Bit_Type.T.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.T.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -213,7 +211,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.T.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.T.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
                 ' CS and CE share the row of CT in the same way: they are looked up and added
@@ -227,7 +225,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_EN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.CT.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.CT.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If add8.Count > 0 Then
@@ -235,7 +233,7 @@ Partial Public Class IoRemarkLookup
                                 add8(0).E_CN = Explain
                                 _repository.UpdateAsync(add8(0), Nothing)
                             Else
-                                Add(Addr, Bit_Type.CT.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.CT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
             End Select
