@@ -28,6 +28,7 @@ Partial Public Class PLCNumInput1
 
     Public Sub New()
         AddHandler ValueChanged, AddressOf PLCNumericUpDown_ValueChanged
+        AddHandler MouseDown, AddressOf PLCNumInput1_MouseDown
     End Sub
 
     Public Property Type As Data_Type
