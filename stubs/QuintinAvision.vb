@@ -173,7 +173,7 @@ Namespace QuintinAvision
         Public Property Ratio As Double = 10
 
         Public Sub CaptureImage(ByRef bmp As Bitmap)
-            Dim p = If(Stage Is Nothing, PointF.Empty, Stage())
+            Dim p = If(Stage Is Nothing, PointF.Empty, Stage.Invoke())
             ' The table origin's mark, seen from the camera: the table moves opposite to the camera.
             Dim mx = ImageWidth / 2 - p.X * 1000 / Ratio
             Dim my = ImageHeight / 2 + p.Y * 1000 / Ratio
