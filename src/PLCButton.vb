@@ -37,7 +37,7 @@ Public Class PLCButton
     Private Pressed As Boolean
 
     ''' <summary>The bit the look follows, with Reverse applied.</summary>
-    Public ReadOnly Property BitOn As Boolean
+    Private ReadOnly Property BitOn As Boolean
         Get
             Return PlcController.Bit(RType, RAddr) Xor Reverse
         End Get
@@ -60,7 +60,7 @@ Public Class PLCButton
     End Sub
 
     ''' <summary>Shows the state of the read bit and applies the gate.</summary>
-    Public Sub UpdateLook()
+    Private Sub UpdateLook()
         Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
         If Enabled <> Allow Then Enabled = Allow
         If Not Allow Then Release()

@@ -8,7 +8,7 @@ Public Class PLCForm
     Inherits Form
 
     ''' <summary>The least user level that the form's controls need, set by SetUser.</summary>
-    Public Property UserLevel As _User = _User.来宾
+    Private UserLevel As _User = _User.来宾
 
     ''' <summary>Sets the user level that the form's controls need (DisControl: SetUser(UserDJ)).</summary>
     Public Sub SetUser(User As _User)

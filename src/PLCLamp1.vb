@@ -23,7 +23,7 @@ Public Class PLCLamp1
     End Sub
 
     ''' <summary>The state of the bit.</summary>
-    Public ReadOnly Property BitOn As Boolean
+    Private ReadOnly Property BitOn As Boolean
         Get
             Return PlcController.Bit(Type, Addr)
         End Get
@@ -44,7 +44,7 @@ Public Class PLCLamp1
         UpdateLook()
     End Sub
 
-    Public Sub UpdateLook()
+    Private Sub UpdateLook()
         Dim IsOn As Boolean = BitOn
         Dim Back As Color = If(IsOn, Color.Lime, Color.DarkGray)
         If BackColor <> Back Then BackColor = Back

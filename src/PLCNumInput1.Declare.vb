@@ -118,7 +118,7 @@ Partial Public Class PLCNumInput1
     End Function
 
     ''' <summary>The stored value in shown units, as the change handler scales it.</summary>
-    Public Function StoredValue() As Double
+    Private Function StoredValue() As Double
         Dim Scale As Double = 10 ^ DecimalPlaces
         Dim Area() As Bit16_Base = WordArea(MyType)
         If Area IsNot Nothing Then
@@ -146,7 +146,7 @@ Partial Public Class PLCNumInput1
     End Function
 
     ''' <summary>Loads the stored value into the box (kept within Minimum and Maximum) under MyChange.</summary>
-    Public Sub LoadValue()
+    Private Sub LoadValue()
         Dim Stored As Decimal = ToDecimal(StoredValue())
         If Stored < Minimum Then Stored = Minimum
         If Stored > Maximum Then Stored = Maximum

@@ -31,7 +31,7 @@ Public Class PLCNumShow
     End Sub
 
     ''' <summary>Shows the value; a source that cannot be read (no axis yet) keeps the last text.</summary>
-    Public Sub UpdateText()
+    Private Sub UpdateText()
         Try
             Dim Shown As String = PlcController.DataShowText(Type, ShowMode, DTType, DecimalPlaces, Addr)
             If Text <> Shown Then Text = Shown
