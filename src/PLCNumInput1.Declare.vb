@@ -159,13 +159,12 @@ Partial Public Class PLCNumInput1
     End Sub
 
     ''' <summary>
-    ''' Shows the value. Text that comes out unchanged raises no TextChanged, so ChangingText is
-    ''' cleared here, else the operator's next entry would not count as an edit (Mono).
+    ''' Shows the value. ChangingText is cleared afterwards: text that comes out unchanged raises
+    ''' no TextChanged to clear it, and the operator's next entry would not count as an edit (Mono).
     ''' </summary>
     Protected Overrides Sub UpdateEditText()
-        Dim Before As String = Text
         MyBase.UpdateEditText()
-        If Text = Before Then ChangingText = False
+        ChangingText = False
     End Sub
 
     Private ReadOnly Property EditAllowed As Boolean

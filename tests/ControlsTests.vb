@@ -69,6 +69,16 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub MaxMinBox_KeepsTheEntryAsADoubleInTheRetentiveStore()
+        Dim Box As New PLCNumInput1 With {.Addr = 5, .Type = Data_Type.MaxMin, .DecimalPlaces = 2, .MinNum = -1000, .MaxNum = 1000}
+        Using F As PLCForm = ScreenWith(Box)
+            Type(Box, "2.75")
+            Assert.Equal(2.75, PlcController.SaveBase.ReadDouble(SaveBase.MaxMin_No + 5 * 8))
+            Assert.Equal(2.75, New SaveBase().ReadDouble(SaveBase.MaxMin_No + 5 * 8))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Button_PressSetsItsBit_AndItsLookFollows()
         PlcController.Bit(Bit_Type.Y, 5.07) = False
         Dim Btn As New PLCButton With {.RType = Bit_Type.Y, .RAddr = 5.07, .WType = Bit_Type.Y, .WAddr = 5.07, .SetType = _SetType.切换开关,
