@@ -118,7 +118,7 @@ Partial Public Class PLCNumInput1
     End Function
 
     ''' <summary>The stored value in shown units, as the change handler scales it.</summary>
-    Public Function StoredValue() As Double
+    Private Function StoredValue() As Double
         Dim Scale As Double = 10 ^ DecimalPlaces
         Dim Area() As Bit16_Base = WordArea(MyType)
         If Area IsNot Nothing Then
@@ -146,7 +146,7 @@ Partial Public Class PLCNumInput1
     End Function
 
     ''' <summary>Loads the stored value into the box (kept within Minimum and Maximum) under MyChange.</summary>
-    Public Sub LoadValue()
+    Private Sub LoadValue()
         Dim Stored As Decimal = ToDecimal(StoredValue())
         If Stored < Minimum Then Stored = Minimum
         If Stored > Maximum Then Stored = Maximum
@@ -159,13 +159,12 @@ Partial Public Class PLCNumInput1
     End Sub
 
     ''' <summary>
-    ''' Shows the value. Text that comes out unchanged raises no TextChanged, so ChangingText is
-    ''' cleared here, else the operator's next entry would not count as an edit (Mono).
+    ''' Shows the value. ChangingText is cleared afterwards: text that comes out unchanged raises
+    ''' no TextChanged to clear it, and the operator's next entry would not count as an edit (Mono).
     ''' </summary>
     Protected Overrides Sub UpdateEditText()
-        Dim Before As String = Text
         MyBase.UpdateEditText()
-        If Text = Before Then ChangingText = False
+        ChangingText = False
     End Sub
 
     Private ReadOnly Property EditAllowed As Boolean
