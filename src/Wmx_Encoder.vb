@@ -28,13 +28,21 @@ Public Class Wmx_Encoder
     End Sub
 
     '//采样编码器状的脉冲数
-    Public Property EncoderPos(Optional PPR As Integer = 1, Optional TurnDistance As Double = 1) As Double
+    Default Public Property EncoderPos(PPR As Integer, Optional TurnDistance As Double = 1) As Double
         Get
-            Return 0
+            Return (Count() - Offset) / PPR * TurnDistance
         End Get
         Set(ByVal Value As Double)
-
+            Offset = Count() - CInt(Math.Round(Value / TurnDistance * PPR))
         End Set
     End Property
+    Private Offset As Integer
+
+    ''' <summary>The 32-bit counter of this channel in the slave's input bytes, signed by Orientation.</summary>
+    Private Function Count() As Integer
+        Dim Data(3) As Byte
+        Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.Io, "编码器读取", Wmx_ControlerBase.IoLib.GetInBytes(NodeInfo.InputAddr + Index * 4, 4, Data))
+        Return If(Orientation = Orientation.反向, -1, 1) * BitConverter.ToInt32(Data, 0)
+    End Function
 End Class
 End Namespace
