@@ -19,6 +19,8 @@ Public Module Program
         If Not [Enum].TryParse(My.Settings.User, Level) Then Level = _User.操作员
         PlcController.User = Level
         Language.SyncLanguage()
+        ' The motion controller, its axes and I/O run before any screen opens (sets PLCRun).
+        Wmx_ControlerBase.Start()
         Return New MainForm
     End Function
 

@@ -43,7 +43,7 @@ Public Class Wmx_ControlerBase
     ''' nodes), switches the servos on, homes the axes and starts the jog scan. True once it runs.
     ''' </summary>
     Public Shared Function Start() As Boolean
-        If PLCRun Then Return True
+        If Wmx3Lib IsNot Nothing Then Return PLCRun
         Wmx3Lib = New WMX3Api
         If Not ErrProcess(ErrModule.WMX3Api, "设备创建", Wmx3Lib.CreateDevice("", DeviceType.DeviceTypeNormal)) Then Return False
         If Not ErrProcess(ErrModule.WMX3Api, "通讯开始", Wmx3Lib.StartCommunication()) Then Return False
