@@ -169,7 +169,6 @@ Partial Public Class CalibrationForm
 
         ' True means a command was issued. The StartPos or StartMov result goes only to
         ' ErrProcess, and a Posi_Mode outside the two cases also reaches here.
-        Axis.CmdRun = True
         Return True
     End Function
 
@@ -253,11 +252,6 @@ Partial Public Class CalibrationForm
         rslt = TsQJuOsJRg.Motion.StartLinearIntplPos(param)
         Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.CoreMotion, "", rslt, False, "", "")
 
-        Axis1.CmdRun = True
-        Axis2.CmdRun = True
-        Axis3.CmdRun = True
-        Axis4.CmdRun = True
-        Axis5.CmdRun = True
         Return True
     End Function
 

@@ -345,7 +345,7 @@ Partial Class CalibrationForm
         '
         'PlcNumShow2
         '
-        Me.PlcNumShow2.Addr = 3
+        Me.PlcNumShow2.Addr = 4
         Me.PlcNumShow2.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.PlcNumShow2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PlcNumShow2.DecimalPlaces = 3

@@ -12,6 +12,7 @@ Public Class MainForm
     Friend WithEvents Pages As New TabControl With {.Dock = DockStyle.Fill}
     Friend WithEvents Menu As New MenuStrip
     Friend WithEvents LanguageBox As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents CalibrationMenu As New ToolStripMenuItem("点胶标定") With {.Name = "CalibrationMenu"}
 
     Public Sub New()
         Text = "PLCAP"
@@ -19,9 +20,19 @@ Public Class MainForm
         LanguageBox.Items.AddRange({Language.LanguageEnum.中文.ToString, Language.LanguageEnum.英文.ToString})
         LanguageBox.SelectedIndex = CInt(Language.SysLanguage)
         Menu.Items.Add(LanguageBox)
+        Menu.Items.Add(CalibrationMenu)
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu
+    End Sub
+
+    ''' <summary>Opens the calibration screen on the motion controller's axes X, Y, Z, C, A (0-4),
+    ''' its first input as the height probe, and camera 0.</summary>
+    Private Sub CalibrationMenu_Click(sender As Object, e As EventArgs) Handles CalibrationMenu.Click
+        Dim Card = Wmx_ControlerBase.Card
+        Dim F As New CalibrationForm
+        F.Init(0, Card.Axis(0), Card.Axis(1), Card.Axis(2), Card.Axis(3), Card.Axis(4), Card.X(0), 0)
+        F.Show()
     End Sub
 
     Private Sub LanguageBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LanguageBox.SelectedIndexChanged

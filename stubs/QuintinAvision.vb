@@ -5,9 +5,9 @@
 '   image pixel coordinates.
 ' - VisionCameras: the camera capture (PLC.Cam.cloneobject.visionOperates(i).CaptureImage(bmp)).
 '   The camera is a device: each VisionOperate hands back a drawn test pattern, a 640 x 480 image of
-'   the table seen from above: a grid and one round dark mark at the table origin. Where the mark
-'   appears follows the camera's place over the table (Stage, in mm; 0,0 when not set) and the
-'   pixel size (Ratio, in µm).
+'   the table seen from above: a grid and one round dark mark at the table origin. The camera rides
+'   on the gantry: where the mark appears follows axes 0 (X) and 1 (Y) of the simulated WMX3
+'   controller (WMX3ApiCLR.vb), in mm, and the pixel size (Ratio, in µm).
 Imports HalconDotNet
 
 Namespace QuintinAvision
@@ -167,13 +167,12 @@ Namespace QuintinAvision
         Public Const ImageHeight As Integer = 480
         Public Const MarkRadius As Integer = 20
 
-        ''' <summary>Where the camera's optical axis is over the table, in mm.</summary>
-        Public Property Stage As Func(Of PointF)
         ''' <summary>Size of one pixel on the table, in µm.</summary>
         Public Property Ratio As Double = 10
 
         Public Sub CaptureImage(ByRef bmp As Bitmap)
-            Dim p = If(Stage Is Nothing, PointF.Empty, Stage.Invoke())
+            Dim Gantry = WMX3ApiCLR.SimEngine.Instance.Axes
+            Dim p As New PointF(CSng(Gantry(0).Position), CSng(Gantry(1).Position))
             ' The table origin's mark, seen from the camera: the table moves opposite to the camera.
             Dim mx = ImageWidth / 2 - p.X * 1000 / Ratio
             Dim my = ImageHeight / 2 + p.Y * 1000 / Ratio
