@@ -19,6 +19,11 @@ Public Class MainForm
         LanguageBox.Items.AddRange({Language.LanguageEnum.中文.ToString, Language.LanguageEnum.英文.ToString})
         LanguageBox.SelectedIndex = CInt(Language.SysLanguage)
         Menu.Items.Add(LanguageBox)
+        For Each Chart As Control In {New Standby, New YieldLog}
+            Chart.Dock = DockStyle.Fill
+            Pages.TabPages.Add(New TabPage(Chart.Name) With {.Name = Chart.Name})
+            Pages.TabPages(Chart.Name).Controls.Add(Chart)
+        Next
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu

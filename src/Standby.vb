@@ -129,14 +129,14 @@ Public Class Standby
         Dim aa() As String
 
         aa = Split(Up, ",")
-        Dim UpState(aa.Length - 1) As Integer
+        Dim UpState(Math.Max(aa.Length, 24) - 1) As Integer
 
         For j = 0 To aa.Length - 1 Step 1
             UpState(j) = CInt(Val(aa(j)))
         Next
 
         aa = Split(down, ",")
-        Dim DownState(aa.Length - 1) As Integer
+        Dim DownState(Math.Max(aa.Length, 24) - 1) As Integer
 
         For j = 0 To aa.Length - 1 Step 1
             DownState(j) = CInt(Val(aa(j)))
@@ -176,8 +176,8 @@ Public Class Standby
             End Using
 
 
-            ' Data holds one comma-separated value per clock hour, in seconds, indexed 0 to 23, so
-            ' it needs at least 24 entries. Dividing by 60 gives minutes: 1830 s is 30.5 min,
+            ' Data holds one comma-separated value per clock hour, in seconds, indexed 0 to 23;
+            ' hours it lacks read as zero. Dividing by 60 gives minutes: 1830 s is 30.5 min,
             ' which at a VScale of 10 is a 305-pixel bar.
             mUpState = UpState(CInt(Int(i11))) / 60 * VScale
             mDownState = DownState(CInt(Int(i11))) / 60 * VScale

@@ -88,7 +88,7 @@ Partial Class YieldLog
 
     End Sub
 
-    Friend WithEvents Timer1 As Timer
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
     Friend WithEvents Button1 As Button
     Friend WithEvents Button3 As Button

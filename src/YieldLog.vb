@@ -20,10 +20,10 @@ Public Class YieldLog
         Try
             ' If the setting cannot be read or converted, 1000 is used and written back to the
             ' file.
-            QLineFH = GetINI(Sys_Dir & "\Sys.ini", "Mode", "", "YieldLogMUnit")
+            QLineFH = GetINI("Mode", "YieldLogMUnit", "", Sys_Dir & "\Sys.ini")
         Catch ex As Exception
             QLineFH = 1000
-            SetINI(Sys_Dir & "\Sys.ini", "Mode", QLineFH, "YieldLogMUnit")
+            SetINI("Mode", "YieldLogMUnit", QLineFH, Sys_Dir & "\Sys.ini")
         End Try
         ' The logical day starts at PLC.log_StartHour, which may hold a fraction (7.5 means
         ' 07:30). Before that time the current day is still yesterday. And binds tighter than Or
@@ -73,12 +73,12 @@ Public Class YieldLog
         ' The record text is comma-separated hourly counts indexed by clock hour 0 to 23. Val
         ' turns text that is not a number into 0.
         Dim bb = Split(DateP, ",")
-        Dim DataP(bb.Length - 1) As Integer
+        Dim DataP(Math.Max(bb.Length, 24) - 1) As Integer
         For i = 0 To bb.Length - 1
             DataP(i) = Val(bb(i))
         Next
         bb = Split(DateADY, ",")
-        Dim DataADY(bb.Length - 1) As Integer
+        Dim DataADY(Math.Max(bb.Length, 24) - 1) As Integer
         For i = 0 To bb.Length - 1
             DataADY(i) = Val(bb(i))
         Next
@@ -411,13 +411,13 @@ Public Class YieldLog
             If QLineFH < 2000 Then
                 QLineFH += 100
                 Panel1.Invalidate()
-                SetINI(Sys_Dir & "\Sys.ini", "Mode", QLineFH, "YieldLogMUnit")
+                SetINI("Mode", "YieldLogMUnit", QLineFH, Sys_Dir & "\Sys.ini")
             End If
         Else
             If QLineFH > 100 Then
                 QLineFH -= 100
                 Panel1.Invalidate()
-                SetINI(Sys_Dir & "\Sys.ini", "Mode", QLineFH, "YieldLogMUnit")
+                SetINI("Mode", "YieldLogMUnit", QLineFH, Sys_Dir & "\Sys.ini")
             End If
         End If
     End Sub

@@ -151,5 +151,17 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property GoToPrevious() As Global.System.Drawing.Bitmap
+            Get
+                Return Image("GoToPrevious")
+            End Get
+        End Property
+
+        Friend ReadOnly Property GoToNextHS() As Global.System.Drawing.Bitmap
+            Get
+                Return Image("GoToNextHS")
+            End Get
+        End Property
+
     End Module
 End Namespace

@@ -19,6 +19,16 @@ Namespace My
                 Return CType(Me("User"), String)
             End Get
         End Property
+
+        ''' <summary>The SQL Server connection of the SQL tables (SqlDataTableBase).</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=(local);Initial Catalog=kintai;Integrated Security=True")>
+        Public ReadOnly Property ConnectionString() As String
+            Get
+                Return CType(Me("ConnectionString"), String)
+            End Get
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
