@@ -21,6 +21,19 @@ Public Class PlcMemoryTests
     End Sub
 
     <Fact>
+    Public Sub DataShowText_ShowsAWordInEachBase()
+        PlcController.DT(300).L = 1234567
+        Dim Show = Function(Mode As ShowModeEnum, View As DT_Type, Places As Integer) PlcController.DataShowText(Data_Type.DataRegister, Mode, View, Places, 300)
+        Assert.Equal("12345.67", Show(ShowModeEnum.十进制, DT_Type.L, 2))
+        Assert.Equal("12D687", Show(ShowModeEnum.十六进制, DT_Type.L, 0))
+        Assert.Equal(Convert.ToString(1234567, 2).PadLeft(32, "0"c), Show(ShowModeEnum.二进制, DT_Type.L, 0))
+        PlcController.DT(300).U = AscW("K") << 8 Or AscW("O")
+        Assert.Equal("KO", Show(ShowModeEnum.字符, DT_Type.U, 0))
+        PlcController.T(5).SV = 150
+        Assert.Equal("15.0", PlcController.DataShowText(Data_Type.TimerSetValue, ShowModeEnum.十进制, DT_Type.U, 1, 5))
+    End Sub
+
+    <Fact>
     Public Sub Bit32_RebuildsTheValueFromTwoWords()
         PlcController.DT(200).L = -123456
         Dim Bit32 As New Bit32_Base
