@@ -11,7 +11,7 @@ Partial Public Class DJ_Edit_Form
     ''' Errors from loading or saving a step end up here. The message box title follows the system
     ''' language.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
             ApplyCommand()
         Catch ex As Exception

@@ -22,7 +22,7 @@ Partial Public Class DJ_Edit_Form
     ''' Copies the live axis position, relative to the origin and less the selected tool's offset,
     ''' into the second-point fields of an arc or circle command.
     ''' </summary>
-    Private Sub 导入位置2_Click(sender As Object, e As EventArgs)
+    Private Sub 导入位置2_Click(sender As Object, e As EventArgs) Handles 导入位置2.Click
 
         ' Without a dispenser there are no axes to read, so the click does nothing.
         If IsNothing(Dispenser) Then Exit Sub

@@ -9,7 +9,7 @@ Partial Class DJ_Edit_Form
     ''' is homed and inside its limits. Which axes are checked depends on the table mode and on the
     ''' command text in ComboBox1.
     ''' </summary>
-    Private Sub 导入位置1_Click(sender As Object, e As EventArgs)
+    Private Sub 导入位置1_Click(sender As Object, e As EventArgs) Handles 导入位置1.Click
         ' With no Dispenser the click does nothing and shows no message.
         If IsNothing(Dispenser) Then Exit Sub
         ' A table mode other than XY, XYZ or XYZCA matches no case, so the click has no effect.

@@ -8,7 +8,7 @@ Namespace PLCAP
 Partial Public Class DJ_Edit_Form
     Inherits PLCForm
 
-    Private Sub DJ_Edit_Form_Load(sender As Object, e As EventArgs)
+    Private Sub DJ_Edit_Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Returning here keeps the designer from running the PlcController, Dispenser and Obj
         ' lookups below.
         If Me.DesignMode Then
@@ -66,7 +66,7 @@ Partial Public Class DJ_Edit_Form
 
         ' Both branches run the same steps and differ in the titles and the strings used for
         ' matching. The English branch matches entries from index 10 against CmdStrE. The other
-        ' branch matches entries 10 to 26 against CmdStr.
+        ' branch matches them against CmdStr.
         Select Case Language.SysLanguage
             Case Language.LanguageEnum.英文
                 ' The command list can be changed only while the controller reports manual mode
@@ -975,13 +975,11 @@ Partial Public Class DJ_Edit_Form
 
                                 End If
 
-                            ' From DJ_Goto onward, this branch compares against CmdStrE, the same
-                            ' as the English branch.
                             Case TypeOf (Obj) Is DJ_Goto
 
                                 For i As Integer = 0 To ComboBox1.Items.Count - 1
 
-                                    If ComboBox1.Items(i) = CmdStrE(27) Then
+                                    If ComboBox1.Items(i) = CmdStr(27) Then
 
                                         ComboBox1.SelectedIndex = i
                                         Exit For
@@ -999,7 +997,7 @@ Partial Public Class DJ_Edit_Form
 
                                 For i As Integer = 0 To ComboBox1.Items.Count - 1
 
-                                    If ComboBox1.Items(i) = CmdStrE(28) Then
+                                    If ComboBox1.Items(i) = CmdStr(28) Then
 
                                         ComboBox1.SelectedIndex = i
                                         Exit For
@@ -1017,7 +1015,7 @@ Partial Public Class DJ_Edit_Form
 
                                 For i As Integer = 0 To ComboBox1.Items.Count - 1
 
-                                    If ComboBox1.Items(i) = CmdStrE(29) Then
+                                    If ComboBox1.Items(i) = CmdStr(29) Then
 
                                         ComboBox1.SelectedIndex = i
                                         Exit For
@@ -1035,7 +1033,7 @@ Partial Public Class DJ_Edit_Form
 
                                 For i As Integer = 0 To ComboBox1.Items.Count - 1
 
-                                    If ComboBox1.Items(i) = CmdStrE(30) Then
+                                    If ComboBox1.Items(i) = CmdStr(30) Then
 
                                         ComboBox1.SelectedIndex = i
                                         Exit For
@@ -1053,7 +1051,7 @@ Partial Public Class DJ_Edit_Form
 
                                 For i As Integer = 0 To ComboBox1.Items.Count - 1
 
-                                    If ComboBox1.Items(i) = CmdStrE(31) Then
+                                    If ComboBox1.Items(i) = CmdStr(31) Then
 
                                         ComboBox1.SelectedIndex = i
                                         Exit For
