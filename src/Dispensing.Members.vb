@@ -13,7 +13,11 @@ Partial Public Class Dispensing
     ''' <summary>Set when the program file changed on disk and must be read again.</summary>
     Public UpData As Boolean
 
-    ''' <summary>The head's axes and table kind.</summary>
+    ''' <summary>The head's axes (of Wmx_ControlerBase.Card), its extra axes and its table kind.</summary>
+    Public AxisX As Wmx_Axis
+    Public AxisY As Wmx_Axis
+    Public AxisZ As Wmx_Axis
+    Public AxisExt As New List(Of Wmx_Axis)
     Public Mode As TableMode = TableMode.XYZ
     ''' <summary>The work origin in axis coordinates; step positions are relative to it.</summary>
     Public OriginPos As XYZPosition
