@@ -138,12 +138,13 @@ Public Class DispensingTests
                          Taught = {f.MyNumericUpDown1.Value, f.MyNumericUpDown2.Value, f.MyNumericUpDown3.Value}
                          ' A Z axis the card has no drive for (it has 0..4) has never been homed.
                          Dis.AxisZ = New Wmx_Axis(5)
+                         f.MyNumericUpDown1.Value = 0D
                          Refused = ClickAndAnswer(f.导入位置1)
                          Kept = f.MyNumericUpDown1.Value
                          f.Close()
                      End Sub)
         Assert.Equal({100.5D, 25D, 2D}, Taught)
         Assert.Equal("警告", Refused)
-        Assert.Equal(100.5D, Kept)
+        Assert.Equal(0D, Kept)
     End Sub
 End Class
