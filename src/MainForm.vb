@@ -21,6 +21,11 @@ Public Class MainForm
         LanguageBox.SelectedIndex = CInt(Language.SysLanguage)
         Menu.Items.Add(LanguageBox)
         Menu.Items.Add(CalibrationMenu)
+        For Each Chart As Control In {New Standby, New YieldLog}
+            Chart.Dock = DockStyle.Fill
+            Pages.TabPages.Add(New TabPage(Chart.Name) With {.Name = Chart.Name})
+            Pages.TabPages(Chart.Name).Controls.Add(Chart)
+        Next
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu
