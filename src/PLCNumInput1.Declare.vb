@@ -159,11 +159,17 @@ Partial Public Class PLCNumInput1
     End Sub
 
     ''' <summary>
-    ''' Shows the value. ChangingText is cleared afterwards: text that comes out unchanged raises
-    ''' no TextChanged to clear it, and the operator's next entry would not count as an edit (Mono).
+    ''' Shows the value: in binary and character mode as PlcController.DataShowText renders it.
+    ''' ChangingText is cleared afterwards: text that comes out unchanged raises no TextChanged to
+    ''' clear it, and the operator's next entry would not count as an edit (Mono).
     ''' </summary>
     Protected Overrides Sub UpdateEditText()
-        MyBase.UpdateEditText()
+        If MyShowMode = ShowModeEnum.二进制 OrElse MyShowMode = ShowModeEnum.字符 Then
+            ChangingText = True
+            Text = PlcController.DataShowText(MyType, MyShowMode, MyDtType, DecimalPlaces, Addr)
+        Else
+            MyBase.UpdateEditText()
+        End If
         ChangingText = False
     End Sub
 

@@ -79,6 +79,25 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub ValueDisplays_ShowTheWordInTheirBase()
+        PlcController.DT(3100).U = 300
+        Dim Show As New PLCNumShow With {.Addr = 3100, .Type = Data_Type.DataRegister, .DTType = DT_Type.U, .ShowMode = ShowModeEnum.十六进制}
+        Dim Box As New PLCNumInput1 With {.Addr = 3100, .Type = Data_Type.DataRegister, .DTType = DT_Type.U, .MinNum = 0, .MaxNum = 65535, .ShowMode = ShowModeEnum.二进制}
+        Using F As PLCForm = ScreenWith(Show)
+            F.Controls.Add(Box)
+            Pump(250)
+            Assert.Equal("12C", Show.Text)
+            Assert.Equal("0000000100101100", Box.Text)
+
+            PlcController.DT(3100).U = 1
+            Pump(250)
+            Assert.Equal("1", Show.Text)
+            Assert.Equal("0000000000000001", Box.Text)
+            Assert.Equal(CUShort(1), PlcController.DT(3100).U)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Button_PressSetsItsBit_AndItsLookFollows()
         PlcController.Bit(Bit_Type.Y, 5.07) = False
         Dim Btn As New PLCButton With {.RType = Bit_Type.Y, .RAddr = 5.07, .WType = Bit_Type.Y, .WAddr = 5.07, .SetType = _SetType.切换开关,
