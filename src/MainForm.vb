@@ -12,6 +12,7 @@ Public Class MainForm
     Friend WithEvents Pages As New TabControl With {.Dock = DockStyle.Fill}
     Friend WithEvents Menu As New MenuStrip
     Friend WithEvents LanguageBox As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend WithEvents IOMenu As New ToolStripMenuItem("I/O")
 
     Public Sub New()
         Text = "PLCAP"
@@ -19,6 +20,7 @@ Public Class MainForm
         LanguageBox.Items.AddRange({Language.LanguageEnum.中文.ToString, Language.LanguageEnum.英文.ToString})
         LanguageBox.SelectedIndex = CInt(Language.SysLanguage)
         Menu.Items.Add(LanguageBox)
+        Menu.Items.Add(IOMenu)
         For Each Chart As Control In {New Standby, New YieldLog}
             Chart.Dock = DockStyle.Fill
             Pages.TabPages.Add(New TabPage(Chart.Name) With {.Name = Chart.Name})
@@ -27,6 +29,12 @@ Public Class MainForm
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu
+    End Sub
+
+    ''' <summary>Opens the I/O monitor.</summary>
+    Private Sub IOMenu_Click(sender As Object, e As EventArgs) Handles IOMenu.Click
+        Dim F As New IOForm
+        F.Show(Me)
     End Sub
 
     Private Sub LanguageBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LanguageBox.SelectedIndexChanged
