@@ -2,11 +2,12 @@ Namespace PLCAP
 ''' <summary>
 ''' The declaration part of PLCNumInput1, the number box bound to one value of the soft-PLC
 ''' memory: Type (area), Addr, DTType (view of the word) and DecimalPlaces (the stored number is
-''' the shown one times 10 ^ DecimalPlaces, but for F, DF and MaxMin). A refresh (every 100 ms,
-''' and when the box is shown) loads the stored value into the box under MyChange; an entry goes to memory through
-''' PLCNumericUpDown_ValueChanged (PLCNumInput1.vb). ShowMode picks the base: hexadecimal is
-''' edited in hex, binary and characters are only shown. IOForm's register and timer rows are
-''' this control.
+''' the shown one times 10 ^ DecimalPlaces, but for F, DF and MaxMin). A refresh (when the box
+''' is shown, then every 100 ms while the operator is not in it) loads the stored value into the
+''' box under MyChange; an entry goes to memory through PLCNumericUpDown_ValueChanged
+''' (PLCNumInput1.vb). ShowMode picks the base: hexadecimal is edited in hex, binary and
+''' characters are only shown. Editing needs the user level UserNum (and manual mode with
+''' Manual). IOForm's register and timer rows are this control.
 ''' </summary>
 Partial Public Class PLCNumInput1
     Inherits NumericUpDown
