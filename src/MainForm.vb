@@ -13,6 +13,7 @@ Public Class MainForm
     Friend WithEvents Menu As New MenuStrip
     Friend WithEvents LanguageBox As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     Friend WithEvents CalibrationMenu As New ToolStripMenuItem("点胶标定") With {.Name = "CalibrationMenu"}
+    Friend WithEvents IOMenu As New ToolStripMenuItem("I/O")
 
     Public Sub New()
         Text = "PLCAP"
@@ -21,6 +22,7 @@ Public Class MainForm
         LanguageBox.SelectedIndex = CInt(Language.SysLanguage)
         Menu.Items.Add(LanguageBox)
         Menu.Items.Add(CalibrationMenu)
+        Menu.Items.Add(IOMenu)
         For Each Chart As Control In {New Standby, New YieldLog}
             Chart.Dock = DockStyle.Fill
             Pages.TabPages.Add(New TabPage(Chart.Name) With {.Name = Chart.Name})
@@ -38,6 +40,12 @@ Public Class MainForm
         Dim F As New CalibrationForm
         F.Init(0, Card.Axis(0), Card.Axis(1), Card.Axis(2), Card.Axis(3), Card.Axis(4), Card.X(0), 0)
         F.Show()
+    End Sub
+
+    ''' <summary>Opens the I/O monitor.</summary>
+    Private Sub IOMenu_Click(sender As Object, e As EventArgs) Handles IOMenu.Click
+        Dim F As New IOForm
+        F.Show(Me)
     End Sub
 
     Private Sub LanguageBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LanguageBox.SelectedIndexChanged
