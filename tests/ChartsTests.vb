@@ -6,7 +6,6 @@ Public Class ChartsTests
 
     Private ReadOnly OldSysDir As String = Module1.Sys_Dir
     Private ReadOnly OldIni As String = Module1.IniFilePath
-    Private ReadOnly OldRun As Boolean = PlcController.PLCRun
 
     Public Sub New()
         Module1.Sys_Dir = IO.Path.Combine(IO.Path.GetTempPath(), "charts-" & Guid.NewGuid.ToString("N"))
@@ -16,7 +15,6 @@ Public Class ChartsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Module1.Sys_Dir = OldSysDir
         Module1.IniFilePath = OldIni
-        PlcController.PLCRun = OldRun
     End Sub
 
     ''' <summary>The log day the charts open on (log_StartHour is 8).</summary>
