@@ -29,6 +29,8 @@ Namespace Kintai.Repositories
         Implements IRepository
 
         Private Shared ReadOnly FileLock As New Object
+        ''' <summary>Keeps strings as they are (LiteDB's default maps "" to null and trims).</summary>
+        Private Shared ReadOnly Mapper As New BsonMapper With {.EmptyStringToNull = False, .TrimWhitespace = False}
         Public ReadOnly Property FileName As String
         Private Disposed As Boolean
 
@@ -41,7 +43,7 @@ Namespace Kintai.Repositories
         Private Function Use(Of TResult)(Work As Func(Of LiteDatabase, TResult)) As TResult
             If Disposed Then Throw New ObjectDisposedException(NameOf(LiteDbRepository))
             SyncLock FileLock
-                Using Db As New LiteDatabase(New ConnectionString With {.Filename = FileName, .Connection = ConnectionType.Direct})
+                Using Db As New LiteDatabase(New ConnectionString With {.Filename = FileName, .Connection = ConnectionType.Direct}, Mapper)
                     Return Work(Db)
                 End Using
             End SyncLock
