@@ -83,8 +83,8 @@ Public Class IOMonitorTests
 
     <Fact>
     Public Sub DtWordTypedIntoANumberBox_ShowsInEachDataTypeAndBase()
-        PlcController.User = _User.景泰
         Dim F As IOForm = OpenMonitor()
+        PlcController.User = _User.景泰
         Find(Of TabControl)(F, "TabControl1").SelectedIndex = 1
         Find(Of ComboBox)(F, "ComboBox2").SelectedIndex = 6
         Find(Of NumericUpDown)(F, "NumericUpDown2").Value = 100
@@ -182,5 +182,30 @@ Public Class IOMonitorTests
         Assert.Equal("Door closed", Db.Remarks(Bit_Type.X, 0.01))
         Assert.Equal(1, Db._repository.GetListAsync(Of Io_row)(Function(r) True, 0, 50).Result.Item2)
         Db._repository.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub RemarkEditedByMiddleClickOnAWord_ShowsInTheRegisterView()
+        Dim F As IOForm = OpenMonitor()
+        PlcController.User = _User.管理员
+        Find(Of TabControl)(F, "TabControl1").SelectedIndex = 1
+        Find(Of NumericUpDown)(F, "NumericUpDown2").Value = 5
+        Pump(100)
+        Dim Box = DirectCast(Cell(F, "TableLayoutPanel9", 1, 1), PLCNumInput1)
+        ' The operator types into the dialog the middle click opens and presses OK.
+        Dim Typist As New Timer With {.Interval = 50}
+        AddHandler Typist.Tick, Sub()
+                                    Dim Dialog = Application.OpenForms.OfType(Of RemarksEditForm).FirstOrDefault
+                                    If Dialog Is Nothing Then Return
+                                    Typist.Stop()
+                                    Dialog.Remarks = "Feeder ready"
+                                    Dialog.AcceptButton.PerformClick()
+                                End Sub
+        Typist.Start()
+        Dim Press = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Press.Invoke(Box, {New MouseEventArgs(MouseButtons.Middle, 1, 5, 5, 0)})
+        Pump(200)
+        Assert.Equal("Feeder ready", Cell(F, "TableLayoutPanel9", 3, 1).Text)
+        Assert.Equal("", Cell(F, "TableLayoutPanel9", 3, 2).Text)
     End Sub
 End Class
