@@ -15,6 +15,10 @@ Public Class IOMonitorTests
         CloseMain()
         Language.SysLanguage = Language.LanguageEnum.中文
         PlcController.User = OldUser
+        Try
+            IO.Directory.Delete(Module1.Sys_Dir, True)
+        Catch ex As IO.IOException
+        End Try
         Module1.Sys_Dir = OldSysDir
     End Sub
 
