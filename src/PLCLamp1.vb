@@ -2,8 +2,7 @@ Namespace PLCAP
 ''' <summary>
 ''' A lamp that shows one bit of the soft-PLC memory: Type and Addr (word + bit / 100, as in
 ''' "X12.05"; for T and CT the timer or counter number). Lit, it shows OnShowText on a green
-''' ground, unlit OffShowText on grey. A click flips the bit for a user at level UserNum or above
-''' (and in manual mode when Manual is set).
+''' ground, unlit OffShowText on grey.
 ''' </summary>
 Public Class PLCLamp1
     Inherits Label
@@ -52,11 +51,21 @@ Public Class PLCLamp1
         If Text <> Shown Then Text = Shown
     End Sub
 
-    Protected Overrides Sub OnClick(e As EventArgs)
-        MyBase.OnClick(e)
-        If PLCForm.Allowed(Me, True, UserNum, Manual, 0) Then
-            PlcController.Bit(Type, Addr) = Not PlcController.Bit(Type, Addr)
-            UpdateLook()
+    ''' <summary>
+    ''' A middle click by a user of level 3 and up edits the bit's remark and explanation, as
+    ''' PLCNumInput1 does for a word, and has the I/O monitor show them.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        If PlcController.User >= 3 AndAlso e.Button = MouseButtons.Middle Then
+            Dim Db As New IoRemarkLookup("ＩＯ备注", 1)
+            Using F As New RemarksEditForm With {.Text = "Remarks " & OffShowText, .Remarks = Db.Remarks(Type, Addr), .Explain = Db.Explain(Type, Addr)}
+                If F.ShowDialog() = DialogResult.OK Then
+                    Db.Update(Type, Addr, F.Remarks, F.Explain)
+                    IOForm.DataUpdate = True
+                End If
+            End Using
+            Db._repository.Dispose()
         End If
     End Sub
 

@@ -157,11 +157,8 @@ Public Class IOMonitorTests
     <Fact>
     Public Sub RemarkForX0_01_ShowsBesideItsLamp_AfterTheEditAndAfterARestart()
         Dim F As IOForm = OpenMonitor()
-        Dim Db As New IoRemarkLookup("ＩＯ备注", 1)
-        Db.Update(Bit_Type.X, 0.01, "Door closed", "Safety door switch")
-        Db._repository.Dispose()
-        IOForm.DataUpdate = True
-        Pump(200)
+        PlcController.User = _User.管理员
+        MiddleClickAndType(Cell(F, "TableLayoutPanel1", 0, 2), "Door closed", "Safety door switch")
         Assert.Equal("Door closed", Cell(F, "TableLayoutPanel1", 2, 2).Text)
         Assert.Equal("", Cell(F, "TableLayoutPanel1", 2, 3).Text)
         CloseMain()
@@ -195,21 +192,25 @@ Public Class IOMonitorTests
         Find(Of TabControl)(F, "TabControl1").SelectedIndex = 1
         Find(Of NumericUpDown)(F, "NumericUpDown2").Value = 5
         Pump(100)
-        Dim Box = DirectCast(Cell(F, "TableLayoutPanel9", 1, 1), PLCNumInput1)
-        ' The operator types into the dialog the middle click opens and presses OK.
+        MiddleClickAndType(Cell(F, "TableLayoutPanel9", 1, 1), "Feeder ready", "")
+        Assert.Equal("Feeder ready", Cell(F, "TableLayoutPanel9", 3, 1).Text)
+        Assert.Equal("", Cell(F, "TableLayoutPanel9", 3, 2).Text)
+    End Sub
+
+    ''' <summary>A middle click on a lamp or number box; the operator types into the dialog it opens and presses OK.</summary>
+    Private Shared Sub MiddleClickAndType(Target As Control, Remarks As String, Explain As String)
         Dim Typist As New Timer With {.Interval = 50}
         AddHandler Typist.Tick, Sub()
                                     Dim Dialog = Application.OpenForms.OfType(Of RemarksEditForm).FirstOrDefault
                                     If Dialog Is Nothing Then Return
                                     Typist.Stop()
-                                    Dialog.Remarks = "Feeder ready"
+                                    Dialog.Remarks = Remarks
+                                    Dialog.Explain = Explain
                                     Dialog.AcceptButton.PerformClick()
                                 End Sub
         Typist.Start()
         Dim Press = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        Press.Invoke(Box, {New MouseEventArgs(MouseButtons.Middle, 1, 5, 5, 0)})
+        Press.Invoke(Target, {New MouseEventArgs(MouseButtons.Middle, 1, 5, 5, 0)})
         Pump(200)
-        Assert.Equal("Feeder ready", Cell(F, "TableLayoutPanel9", 3, 1).Text)
-        Assert.Equal("", Cell(F, "TableLayoutPanel9", 3, 2).Text)
     End Sub
 End Class
