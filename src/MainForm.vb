@@ -31,6 +31,20 @@ Public Class MainForm
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu
+        AddHandler Language.FormLanguageChange, AddressOf Language_FormLanguageChange
+    End Sub
+
+    ''' <summary>The pages are user controls, which Language re-texts only when asked.</summary>
+    Private Sub Language_FormLanguageChange(OldLanguage As Language.LanguageEnum, NewLanguage As Language.LanguageEnum)
+        For Each Page As TabPage In Pages.TabPages
+            For Each Screen As UserControl In Page.Controls.OfType(Of UserControl)
+                Language.SetLanguage(Screen)
+            Next
+        Next
+    End Sub
+
+    Private Sub MainForm_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler Language.FormLanguageChange, AddressOf Language_FormLanguageChange
     End Sub
 
     ''' <summary>Opens the calibration screen on the motion controller's axes X, Y, Z, C, A (0-4),
@@ -39,12 +53,14 @@ Public Class MainForm
         Dim Card = Wmx_ControlerBase.Card
         Dim F As New CalibrationForm
         F.Init(0, Card.Axis(0), Card.Axis(1), Card.Axis(2), Card.Axis(3), Card.Axis(4), Card.X(0), 0)
+        Language.SetLanguage(F)
         F.Show()
     End Sub
 
     ''' <summary>Opens the I/O monitor.</summary>
     Private Sub IOMenu_Click(sender As Object, e As EventArgs) Handles IOMenu.Click
         Dim F As New IOForm
+        Language.SetLanguage(F)
         F.Show(Me)
     End Sub
 

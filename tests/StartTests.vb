@@ -10,4 +10,16 @@ Public Class StartTests
             Assert.NotNull(PlcController.SaveBase)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LanguageBox_SwitchesTheUiLanguage_AndKeepsIt()
+        Using Main As MainForm = Program.Start()
+            Main.Show()
+            Main.LanguageBox.SelectedIndex = 1
+            Assert.Equal("en-US", Threading.Thread.CurrentThread.CurrentUICulture.Name)
+            Assert.Equal(Language.LanguageEnum.英文, New SaveBase().ReadByte(SaveBase.Language_No))
+            Main.LanguageBox.SelectedIndex = 0
+            Assert.Equal("zh-CN", Threading.Thread.CurrentThread.CurrentUICulture.Name)
+        End Using
+    End Sub
 End Class
