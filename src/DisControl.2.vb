@@ -165,7 +165,7 @@ Partial Public Class DisControl
         If (PlcController.User >= UserDJ) And PlcController.Manual(Dispenser.ProgramNum) Then
             ' Each shortcut also checks its toolbar button's Enabled state, so the keys follow the
             ' same rules as the buttons.
-            If (sender.modifiers And Keys.Control) = Keys.Control Then
+            If (e.Modifiers And Keys.Control) = Keys.Control Then
                 Select Case e.KeyCode
                     Case Keys.X
                         If 剪切.Enabled Then Cut()
@@ -189,7 +189,7 @@ Partial Public Class DisControl
             End If
             ' The Ctrl and Shift blocks are independent, so one key event can match both if both
             ' modifiers are held.
-            If (sender.modifiers And Keys.Shift) = Keys.Shift Then
+            If (e.Modifiers And Keys.Shift) = Keys.Shift Then
                 Select Case e.KeyCode
                     Case Keys.Up
                         If 上移.Enabled Then MoveUp()

@@ -88,7 +88,7 @@ Partial Public Class DisControl
     Private Sub HMouseUpHandler(sender As Object, e As HalconDotNet.HMouseEventArgs)
         If C_NdividualImage1.hWindow_Final1.Image Is Nothing Then Exit Sub
     End Sub
-    Private Sub DJForm_Disposed(sender As Object, e As EventArgs)
+    Private Sub DJForm_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         Dispenser = Nothing
         ' Clearing LoadComp keeps a pending Timer2 tick from drawing or saving after disposal.
         LoadComp = False
@@ -97,7 +97,7 @@ Partial Public Class DisControl
         Me.ImageViewer1?.Image?.Dispose()
         Me.ImageViewer1?.Dispose()
     End Sub
-    Private Sub DJForm_Load(sender As Object, e As EventArgs)
+    Private Sub DJForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         PlcController.SetManualNum(Me, Dispenser.ProgramNum)
         Me.SplitContainer1.SplitterWidth = 9
         ' LoadComp stays false while the grid and controls are set up, so value and selection
@@ -361,7 +361,7 @@ Partial Public Class DisControl
     ''' Each edit restarts Timer2, so recolouring and saving run once, after edits stop for one
     ''' interval. Nothing is queued before loading completes.
     ''' </summary>
-    Private Sub DotTableDataGridView_CellValueChanged()
+    Private Sub DotTableDataGridView_CellValueChanged() Handles DotTableDataGridView.CellValueChanged
         If LoadComp Then
             Timer2.Stop()
             Timer2.Start()

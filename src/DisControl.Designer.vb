@@ -13,7 +13,7 @@ Partial Class DisControl
         Dim PointContour1 As Vision.PointContour = New Vision.PointContour()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
-        Me.C_NdividualImage1 = New ZalbetoAvision.C_NdividualImage()
+        Me.C_NdividualImage1 = New QuintinAvision.C_NdividualImage()
         Me.ImageViewer1 = New Vision.ImageViewer()
         Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
         Me.DotTableDataGridView = New System.Windows.Forms.DataGridView()
@@ -113,7 +113,7 @@ Partial Class DisControl
         '
         'C_NdividualImage1
         '
-        Me.C_NdividualImage1.ControlVision = ZalbetoAvision.IsVision._10_20
+        Me.C_NdividualImage1.ControlVision = QuintinAvision.IsVision._10_20
         Me.C_NdividualImage1.DefaultText = "未解锁，请先上位机解锁"
         resources.ApplyResources(Me.C_NdividualImage1, "C_NdividualImage1")
         Me.C_NdividualImage1.Name = "C_NdividualImage1"

@@ -47,7 +47,19 @@ Partial Public Class DisControl
     Public DefaultValue As My_Default
     Public UserDJ As _User = _User.工程师
 
+    ''' <summary>Index of the selected row of the table, -1 when none is selected.</summary>
     Private Property SelectionPosition As Integer
+        Get
+            If DotTableDataGridView.SelectedRows.Count = 0 Then Return -1
+            Return DotTableDataGridView.SelectedRows(0).Index
+        End Get
+        Set(value As Integer)
+            If value >= 0 AndAlso value < DotTableDataGridView.Rows.Count Then
+                DotTableDataGridView.CurrentCell = DotTableDataGridView.Rows(value).Cells(1)
+                DotTableDataGridView.Rows(value).Selected = True
+            End If
+        End Set
+    End Property
 
     Public Sub New()
         InitializeComponent()
@@ -118,7 +130,7 @@ Partial Public Class DisControl
 
 
     '放大缩小控件的缩放比例
-    Private Sub ImageViewer1_ZoomChange(ByVal sender As Vision.ImageViewer, ByVal zoom As Double)
+    Private Sub ImageViewer1_ZoomChange(ByVal sender As Vision.ImageViewer, ByVal zoom As Double) Handles ImageViewer1.ImageZoomed
         原画.Checked = ImageViewer1.Zoom = 1.0
         自适应.Checked = ImageViewer1.Zoom = ImageViewer1.ZoomToFitZoom
     End Sub

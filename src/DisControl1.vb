@@ -6,7 +6,7 @@ Partial Public Class DisControl
 
     Dim LoadComp As Boolean
     Dim PanelScale As Double
-    Private Sub AxCWIMAQViewer1_RoiChanged(sender As Vision.ImageViewer, ByVal e As Vision.Contour.ContoursChangedAction)
+    Private Sub AxCWIMAQViewer1_RoiChanged(sender As Vision.ImageViewer, ByVal e As Vision.Contour.ContoursChangedAction) Handles ImageViewer1.RoiChanged
         ' Events fired while the control is still loading are ignored.
         If Not LoadComp Then Exit Sub
         Select Case e

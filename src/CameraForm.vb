@@ -1,0 +1,41 @@
+Namespace PLCAP
+''' <summary>
+''' Camera settings, opened from the program editor: per camera the pixel of the optical axis
+''' (OrgX, OrgY) and the size of one pixel in µm (Ratio), edited in place in Camera's tables.
+''' </summary>
+Public Class CameraForm
+    Inherits Form
+
+    Friend WithEvents Table As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False,
+        .AllowUserToDeleteRows = False, .RowHeadersVisible = False,
+        .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
+
+    Public Sub New()
+        ' The program editor finds an open camera window by this name.
+        Name = "我们到此一游"
+        Text = If(Language.SysLanguage = Language.LanguageEnum.英文, "Camera settings", "相机设置")
+        ClientSize = New Size(420, 200)
+        Table.Columns.Add("Cam", If(Language.SysLanguage = Language.LanguageEnum.英文, "Camera", "相机"))
+        Table.Columns.Add("OrgX", "OrgX")
+        Table.Columns.Add("OrgY", "OrgY")
+        Table.Columns.Add("Ratio", "Ratio")
+        Table.Columns(0).ReadOnly = True
+        For i As Integer = 0 To Camera.OrgX.Length - 1
+            Table.Rows.Add(i + 1, Camera.OrgX(i), Camera.OrgY(i), Camera.Ratio(i))
+        Next
+        Controls.Add(Table)
+    End Sub
+
+    Private Sub Table_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles Table.CellValueChanged
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 1 Then Return
+        Dim v As Double
+        If Not Double.TryParse(CStr(Table.Rows(e.RowIndex).Cells(e.ColumnIndex).Value), v) Then Return
+        Select Case e.ColumnIndex
+            Case 1 : Camera.OrgX(e.RowIndex) = v
+            Case 2 : Camera.OrgY(e.RowIndex) = v
+            Case 3 : Camera.Ratio(e.RowIndex) = v
+        End Select
+    End Sub
+
+End Class
+End Namespace
