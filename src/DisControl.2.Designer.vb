@@ -38,7 +38,7 @@ Partial Class DisControl
     Friend WithEvents 导入 As System.Windows.Forms.ToolStripButton
     Friend WithEvents 参数DataGridViewTextBoxColumn As DataGridViewTextBoxColumn
     Friend WithEvents Status1 As ToolStripStatusLabel
-    Friend WithEvents Timer3 As Timer
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
     Friend WithEvents 移动 As ToolStripButton
     Friend WithEvents 选择 As ToolStripButton
     Friend WithEvents DotTableDataGridView As DataGridView

@@ -243,14 +243,14 @@ Partial Public Class DisControl
         If iDMC < 0 Then iDMC = Dispenser.iDMC
         Dim file As String = ProgramFile(iDMC, Dispenser.EditNum)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
-        IO.File.WriteAllLines(file, Snapshot(DotTableDataGridView), Text.Encoding.UTF8)
+        IO.File.WriteAllLines(file, Snapshot(DotTableDataGridView), System.Text.Encoding.UTF8)
     End Sub
 
     ''' <summary>Loads the program of the current station of this head into the table.</summary>
     Private Sub Read_db()
         Dim file As String = ProgramFile(Dispenser.iDMC, Dispenser.EditNum)
         Dim lines As String() = {}
-        If IO.File.Exists(file) Then lines = IO.File.ReadAllLines(file, Text.Encoding.UTF8)
+        If IO.File.Exists(file) Then lines = IO.File.ReadAllLines(file, System.Text.Encoding.UTF8)
         Fill(DotTableDataGridView, lines)
         UndoList.Clear()
         RedoList.Clear()
