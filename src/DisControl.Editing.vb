@@ -243,7 +243,7 @@ Partial Public Class DisControl
         If iDMC < 0 Then iDMC = Dispenser.iDMC
         Dim file As String = ProgramFile(iDMC, Dispenser.EditNum)
         IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(file))
-        IO.File.WriteAllLines(file, Snapshot(DotTableDataGridView), System.Text.Encoding.UTF8)
+        IO.File.WriteAllLines(file, Snapshot(DotTableDataGridView), New System.Text.UTF8Encoding(False))
     End Sub
 
     ''' <summary>Loads the program of the current station of this head into the table.</summary>
