@@ -58,11 +58,11 @@ Partial Public Class DisControl
         End If
     End Sub
     Private Sub ClickDoubleHandler(sender As Object, e As HalconDotNet.HMouseEventArgs)
-        ' A move is requested only when the dispenser is idle, neither axis check returns true, no
+        ' A move is requested only when the dispenser is idle, neither axis is running, no
         ' earlier Go is pending and an image is shown.
         If Not Dispenser.Busy AndAlso
-            Not Dispenser.AxisX(False) AndAlso
-            Not Dispenser.AxisY(False) AndAlso
+            Not Dispenser.AxisX.CmdRun AndAlso
+            Not Dispenser.AxisY.CmdRun AndAlso
             Not Dispenser.Go AndAlso
             C_NdividualImage1.hWindow_Final1.Image IsNot Nothing Then
             ' Go_Type and Go_MoveOffsetSelect are set before Go so the request is complete when Go

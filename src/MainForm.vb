@@ -12,6 +12,8 @@ Public Class MainForm
     Friend WithEvents Pages As New TabControl With {.Dock = DockStyle.Fill}
     Friend WithEvents Menu As New MenuStrip
     Friend WithEvents LanguageBox As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    ''' <summary>The dispensing-program editor of the current product's first head.</summary>
+    Friend Editor As DisControl
 
     Public Sub New()
         Text = "PLCAP"
@@ -24,6 +26,12 @@ Public Class MainForm
             Pages.TabPages.Add(New TabPage(Chart.Name) With {.Name = Chart.Name})
             Pages.TabPages(Chart.Name).Controls.Add(Chart)
         Next
+        PlcController.CurrentProductName = GetINI("Product", "Name", "1", IniFilePath)
+        Editor = New DisControl With {.Dock = DockStyle.Fill, .Dispenser = PlcController.Dis(0),
+            .Auto_Type = [Enum].Parse(GetType(DisControl.Type), GetINI("Product", "AutoType", "Null", IniFilePath)),
+            .EditStr = [Enum].GetValues(GetType(Dispensing.DJ_Type)).Cast(Of Dispensing.DJ_Type).Where(Function(t) t >= 0).ToList}
+        Pages.TabPages.Add("Editor", If(Language.SysLanguage = Language.LanguageEnum.英文, "Program", "点胶程序"))
+        Pages.TabPages("Editor").Controls.Add(Editor)
         Controls.Add(Pages)
         Controls.Add(Menu)
         MainMenuStrip = Menu
