@@ -15,10 +15,13 @@ Public Class StartTests
     Public Sub LanguageBox_SwitchesTheUiLanguage_AndKeepsIt()
         Using Main As MainForm = Program.Start()
             Main.Show()
-            Main.LanguageBox.SelectedIndex = 1
-            Assert.Equal("en-US", Threading.Thread.CurrentThread.CurrentUICulture.Name)
-            Assert.Equal(Language.LanguageEnum.英文, New SaveBase().ReadByte(SaveBase.Language_No))
-            Main.LanguageBox.SelectedIndex = 0
+            Try
+                Main.LanguageBox.SelectedIndex = 1
+                Assert.Equal("en-US", Threading.Thread.CurrentThread.CurrentUICulture.Name)
+                Assert.Equal(CByte(Language.LanguageEnum.英文), PlcController.SaveBase.ReadByte(SaveBase.Language_No))
+            Finally
+                Main.LanguageBox.SelectedIndex = 0
+            End Try
             Assert.Equal("zh-CN", Threading.Thread.CurrentThread.CurrentUICulture.Name)
         End Using
     End Sub
