@@ -42,7 +42,6 @@ Partial Public Class Dispensing
     ''' and Go_MoveOffsetSelect the tool whose offset applies. Go is raised last and cleared when
     ''' the move is done.
     ''' </summary>
-    Public Go As Boolean
     Public Go_X As Integer
     Public Go_Y As Integer
     Public Go_Z As Integer

@@ -10,6 +10,7 @@ Partial Public Class EditorTests
 
     ''' <summary>Writes a program for head 0, station 0, as the editor keeps it.</summary>
     Private Shared Sub Store(ParamArray steps As Object())
+        Wmx_ControlerBase.Start()
         Dim f As String = DisControl.ProgramFile(0, 0)
         Directory.CreateDirectory(Path.GetDirectoryName(f))
         File.WriteAllLines(f, steps.Select(Function(s) Dispensing.DJ_GetStr(s, Dis())).ToArray, System.Text.Encoding.UTF8)
@@ -111,6 +112,34 @@ Partial Public Class EditorTests
             Assert.Equal(5, l.Length)
             Assert.Equal(l(1), l(3))
             Assert.IsType(Of Dispensing.DJ_Line)(Dispensing.DJ_SetStr(l(1), Dis()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MoveToWhileHeld_TakesTheHeadToTheStep_AndLettingGoStopsIt()
+        Store(Program4())
+        Using main = Open()
+            Dim Press = Sub(Name As String) GetType(ToolStripItem).GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).
+                Invoke(main.Editor.移动到, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+            Dis.AxisX.Move(0, 1000) : Dis.AxisY.Move(0, 1000) : Dis.AxisZ.Move(0, 1000)
+            Pump(300)
+            SelectRow(main, 2)
+            Press("OnMouseDown")
+            Pump(100)
+            Press("OnMouseUp")
+            Pump(100)
+            Assert.False(Dis.AxisX.CmdRun)
+            Assert.InRange(Dis.AxisX.Position, 0.5, 59)
+            Press("OnMouseDown")
+            Dim Until = Now.AddSeconds(5)
+            Do While Dis.Go AndAlso Now < Until
+                Pump(20)
+            Loop
+            Assert.False(Dis.Go)
+            Assert.Equal(60.0, Dis.AxisX.Position, 3)
+            Assert.Equal(10.0, Dis.AxisY.Position, 3)
+            Assert.Equal(1.0, Dis.AxisZ.Position, 3)
+            Press("OnMouseUp")
         End Using
     End Sub
 
