@@ -72,6 +72,8 @@ Public Class ControlsTests
     Public Sub MaxMinBox_KeepsTheEntryAsADoubleInTheRetentiveStore()
         Dim Box As New PLCNumInput1 With {.Addr = 5, .Type = Data_Type.MaxMin, .DecimalPlaces = 2, .MinNum = -1000, .MaxNum = 1000}
         Using F As PLCForm = ScreenWith(Box)
+            ' The store in Sys_Dir, as a start there opens it (a test that moved Sys_Dir may have opened it elsewhere).
+            PlcController.SaveBase = New SaveBase
             Type(Box, "2.75")
             Assert.Equal(2.75, PlcController.SaveBase.ReadDouble(SaveBase.MaxMin_No + 5 * 8))
             Assert.Equal(2.75, New SaveBase().ReadDouble(SaveBase.MaxMin_No + 5 * 8))
@@ -125,6 +127,8 @@ Public Class ControlsTests
             Assert.True(PlcController.JogP(2))
             GetType(PLCButton).GetMethod("OnMouseUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Btn, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
             Assert.False(PlcController.JogP(2))
+            ' A jog the scan started in between stops at its next pass (20 ms), before another test moves axis 2.
+            Pump(100)
         End Using
     End Sub
 

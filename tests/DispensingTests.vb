@@ -2,6 +2,20 @@ Imports System.Reflection
 
 ''' <summary>Dispensing's steps: the stored line of each command and the step dialog.</summary>
 Public Class DispensingTests
+    Implements IDisposable
+
+    Private ReadOnly OldUser As _User = PlcController.User
+
+    ''' <summary>The dialog's buttons need the editor's user level (UserDJ); its messages are in Chinese.</summary>
+    Public Sub New()
+        PlcController.User = _User.工程师
+        Language.SyncLanguage()
+        Language.SysLanguage = Language.LanguageEnum.中文
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        PlcController.User = OldUser
+    End Sub
 
     ''' <summary>The step types in DJ_Type order (0..31).</summary>
     Private Shared ReadOnly StepTypes As Type() = {
@@ -55,6 +69,7 @@ Public Class DispensingTests
     ''' <summary>Opens the shared dialog as the editor does, with every command listed.</summary>
     Private Shared Function OpenDialog(Dis As Dispensing, Obj As Object, MyOption As DJ_Edit_Form._Option) As DJ_Edit_Form
         Dim f As DJ_Edit_Form = PlcController.DJ_Edit_Form
+        f.SetUser(_User.工程师)
         f.Obj = Obj
         f.Dispenser = Dis
         f.MyOption = MyOption
