@@ -13,28 +13,7 @@ Public Class MyButton
     Public Property ManualNum As Integer
     Public Property UserNum As _User
 
-    Private WithEvents GateTimer As New System.Windows.Forms.Timer With {.Interval = 100}
-
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        GateTimer.Start()
-        GateTimer_Tick(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        GateTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub GateTimer_Tick(sender As Object, e As EventArgs) Handles GateTimer.Tick
-        Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
-        If Enabled <> Allow Then Enabled = Allow
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then GateTimer.Dispose()
-        MyBase.Dispose(disposing)
-    End Sub
+    Private ReadOnly Gate As New ControlTicker(Me, Sub() PLCForm.Gate(Me, EEnabled, UserNum, Manual, ManualNum))
 End Class
 
 ''' <summary>A combo box gated like MyButton.</summary>
@@ -46,28 +25,7 @@ Public Class MyComboBox
     Public Property ManualNum As Integer
     Public Property UserNum As _User
 
-    Private WithEvents GateTimer As New System.Windows.Forms.Timer With {.Interval = 100}
-
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        GateTimer.Start()
-        GateTimer_Tick(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        GateTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub GateTimer_Tick(sender As Object, e As EventArgs) Handles GateTimer.Tick
-        Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
-        If Enabled <> Allow Then Enabled = Allow
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then GateTimer.Dispose()
-        MyBase.Dispose(disposing)
-    End Sub
+    Private ReadOnly Gate As New ControlTicker(Me, Sub() PLCForm.Gate(Me, EEnabled, UserNum, Manual, ManualNum))
 End Class
 
 ''' <summary>A text box gated like MyButton.</summary>
@@ -79,28 +37,7 @@ Public Class MyTextBox_
     Public Property ManualNum As Integer
     Public Property UserNum As _User
 
-    Private WithEvents GateTimer As New System.Windows.Forms.Timer With {.Interval = 100}
-
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        GateTimer.Start()
-        GateTimer_Tick(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        GateTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub GateTimer_Tick(sender As Object, e As EventArgs) Handles GateTimer.Tick
-        Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
-        If Enabled <> Allow Then Enabled = Allow
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then GateTimer.Dispose()
-        MyBase.Dispose(disposing)
-    End Sub
+    Private ReadOnly Gate As New ControlTicker(Me, Sub() PLCForm.Gate(Me, EEnabled, UserNum, Manual, ManualNum))
 End Class
 
 ''' <summary>A label of the axis page.</summary>
@@ -124,25 +61,13 @@ Public Class MyNumericUpDown
     Public Property ManualNum As Integer
     Public Property UserNum As _User
 
-    Private WithEvents GateTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private ReadOnly Gate As New ControlTicker(Me, Sub() PLCForm.Gate(Me, EEnabled, UserNum, Manual, ManualNum))
     Private ClickEditing As Boolean
     Private LastValue As Decimal
 
     Protected Overrides Sub OnHandleCreated(e As EventArgs)
         MyBase.OnHandleCreated(e)
         LastValue = Value
-        GateTimer.Start()
-        GateTimer_Tick(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        GateTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub GateTimer_Tick(sender As Object, e As EventArgs) Handles GateTimer.Tick
-        Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
-        If Enabled <> Allow Then Enabled = Allow
     End Sub
 
     Protected Overrides Sub OnClick(e As EventArgs)
@@ -168,11 +93,6 @@ Public Class MyNumericUpDown
         End If
         LastValue = Value
         MyBase.OnValueChanged(e)
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then GateTimer.Dispose()
-        MyBase.Dispose(disposing)
     End Sub
 End Class
 

@@ -33,7 +33,7 @@ Public Class PLCButton
     Public Property ManualNum As Integer
     Public Property UserNum As _User
 
-    Private WithEvents RefreshTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private ReadOnly Ticker As New ControlTicker(Me, AddressOf UpdateLook)
     Private Pressed As Boolean
 
     ''' <summary>The bit the look follows, with Reverse applied.</summary>
@@ -43,27 +43,14 @@ Public Class PLCButton
         End Get
     End Property
 
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        RefreshTimer.Start()
-        UpdateLook()
-    End Sub
-
     Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        RefreshTimer.Stop()
         Release()
         MyBase.OnHandleDestroyed(e)
     End Sub
 
-    Private Sub RefreshTimer_Tick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
-        UpdateLook()
-    End Sub
-
     ''' <summary>Shows the state of the read bit and applies the gate.</summary>
     Private Sub UpdateLook()
-        Dim Allow As Boolean = PLCForm.Allowed(Me, EEnabled, UserNum, Manual, ManualNum)
-        If Enabled <> Allow Then Enabled = Allow
-        If Not Allow Then Release()
+        If Not PLCForm.Gate(Me, EEnabled, UserNum, Manual, ManualNum) Then Release()
         Dim IsOn As Boolean = BitOn
         Dim Back As Color = If(IsOn, OnColor, OffColor)
         If BackColor <> Back Then BackColor = Back
@@ -119,11 +106,6 @@ Public Class PLCButton
                 If Confirmed() Then PlcController.Bit(WType, WAddr) = Not PlcController.Bit(WType, WAddr)
         End Select
         UpdateLook()
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then RefreshTimer.Dispose()
-        MyBase.Dispose(disposing)
     End Sub
 
 End Class

@@ -30,5 +30,12 @@ Public Class PLCForm
         Return True
     End Function
 
+    ''' <summary>Enables Ctrl as Allowed says; returns that.</summary>
+    Public Shared Function Gate(Ctrl As Control, EEnabled As Boolean, UserNum As _User, Manual As Boolean, ManualNum As Integer) As Boolean
+        Dim Allow As Boolean = Allowed(Ctrl, EEnabled, UserNum, Manual, ManualNum)
+        If Ctrl.Enabled <> Allow Then Ctrl.Enabled = Allow
+        Return Allow
+    End Function
+
 End Class
 End Namespace

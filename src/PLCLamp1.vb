@@ -14,7 +14,7 @@ Public Class PLCLamp1
     Public Property Manual As Boolean
     Public Property UserNum As _User
 
-    Private WithEvents RefreshTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private ReadOnly Ticker As New ControlTicker(Me, AddressOf UpdateLook)
 
     Public Sub New()
         BorderStyle = BorderStyle.Fixed3D
@@ -27,21 +27,6 @@ Public Class PLCLamp1
             Return PlcController.Bit(Type, Addr)
         End Get
     End Property
-
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        RefreshTimer.Start()
-        UpdateLook()
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        RefreshTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub RefreshTimer_Tick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
-        UpdateLook()
-    End Sub
 
     Private Sub UpdateLook()
         Dim IsOn As Boolean = BitOn
@@ -67,11 +52,6 @@ Public Class PLCLamp1
             End Using
             Db._repository.Dispose()
         End If
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then RefreshTimer.Dispose()
-        MyBase.Dispose(disposing)
     End Sub
 
 End Class

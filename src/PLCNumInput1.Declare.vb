@@ -25,7 +25,7 @@ Partial Public Class PLCNumInput1
     Public Property Manual As Boolean
     Public Property UserNum As _User
 
-    Private WithEvents RefreshTimer As New System.Windows.Forms.Timer With {.Interval = 100}
+    Private ReadOnly Ticker As New ControlTicker(Me, AddressOf RefreshFromMemory)
 
     Public Sub New()
         AddHandler ValueChanged, AddressOf PLCNumericUpDown_ValueChanged
@@ -189,27 +189,11 @@ Partial Public Class PLCNumInput1
         If EditAllowed Then MyBase.DownButton()
     End Sub
 
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        RefreshTimer.Start()
-        RefreshTimer_Tick(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        RefreshTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
     ''' <summary>Applies the gate and, while the operator is not editing here, loads the stored value.</summary>
-    Private Sub RefreshTimer_Tick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
+    Private Sub RefreshFromMemory()
         Dim Locked As Boolean = Not EditAllowed
         If Me.ReadOnly <> Locked Then Me.ReadOnly = Locked
         If Not ContainsFocus Then LoadValue()
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then RefreshTimer.Dispose()
-        MyBase.Dispose(disposing)
     End Sub
 
 End Class

@@ -13,22 +13,7 @@ Public Class PLCNumShow
     Public Property DecimalPlaces As Integer
     Public Property UserNum As _User
 
-    Private WithEvents RefreshTimer As New System.Windows.Forms.Timer With {.Interval = 100}
-
-    Protected Overrides Sub OnHandleCreated(e As EventArgs)
-        MyBase.OnHandleCreated(e)
-        RefreshTimer.Start()
-        UpdateText()
-    End Sub
-
-    Protected Overrides Sub OnHandleDestroyed(e As EventArgs)
-        RefreshTimer.Stop()
-        MyBase.OnHandleDestroyed(e)
-    End Sub
-
-    Private Sub RefreshTimer_Tick(sender As Object, e As EventArgs) Handles RefreshTimer.Tick
-        UpdateText()
-    End Sub
+    Private ReadOnly Ticker As New ControlTicker(Me, AddressOf UpdateText)
 
     ''' <summary>Shows the value; a source that cannot be read (no axis yet) keeps the last text.</summary>
     Private Sub UpdateText()
@@ -37,11 +22,6 @@ Public Class PLCNumShow
             If Text <> Shown Then Text = Shown
         Catch ex As Exception
         End Try
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then RefreshTimer.Dispose()
-        MyBase.Dispose(disposing)
     End Sub
 
 End Class
