@@ -33,14 +33,6 @@ Public Class CalibrationTests
         End Sub
     End Class
 
-    Private Shared Sub Pump(Milliseconds As Integer)
-        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
-        Do While Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     Private Shared Sub Click(F As Form, Name As String)
         CType(F.Controls.Find(Name, True)(0), Button).PerformClick()
     End Sub

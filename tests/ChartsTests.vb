@@ -22,14 +22,6 @@ Public Class ChartsTests
         Return If(Now.Hour >= 8, Today, Today.AddDays(-1))
     End Function
 
-    Private Shared Sub Pump(Milliseconds As Integer)
-        Dim Watch = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop While Watch.ElapsedMilliseconds < Milliseconds
-    End Sub
-
     Private Shared Function StartAndShow(Page As String) As MainForm
         Dim Main As MainForm = Program.Start()
         Main.Show()

@@ -1,14 +1,6 @@
 ''' <summary>The PLC controls the screens are made of, on a PLCForm as the screens hold them.</summary>
 Public Class ControlsTests
 
-    Private Shared Sub Pump(Milliseconds As Integer)
-        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
-        Do While Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     Private Shared Function ScreenWith(Ctrl As Control) As PLCForm
         Program.Start().Dispose()
         PlcController.User = _User.操作员

@@ -38,14 +38,6 @@ Partial Public Class EditorTests
         Return main
     End Function
 
-    Private Shared Sub Pump(ms As Integer)
-        Dim t As DateTime = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop While DateTime.Now < t
-    End Sub
-
     Private Shared Function Grid(main As MainForm) As DataGridView
         Return main.Editor.DotTableDataGridView
     End Function

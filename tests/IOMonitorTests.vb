@@ -33,14 +33,6 @@ Public Class IOMonitorTests
         Main = Nothing
     End Sub
 
-    Private Shared Sub Pump(Milliseconds As Integer)
-        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
-        Do While Now < Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     ''' <summary>Starts the program and opens the I/O monitor from the main window's menu.</summary>
     Private Function OpenMonitor() As IOForm
         If Main Is Nothing Then
