@@ -65,21 +65,21 @@ Partial Public Class DisControl
 
     ''' <summary>Undo: the table goes back to the last recorded state.</summary>
     Private Sub Restore(dgv As DataGridView)
-        If UndoList.Count = 0 Then Return
-        Dim row As Integer = SelectionPosition
-        RedoList.Add(Snapshot(dgv))
-        Fill(dgv, UndoList(UndoList.Count - 1))
-        UndoList.RemoveAt(UndoList.Count - 1)
-        AfterChange(row)
+        TakeLast(dgv, UndoList, RedoList)
     End Sub
 
     ''' <summary>Redo: the table takes the state that the last undo left.</summary>
     Private Sub Redo(dgv As DataGridView)
-        If RedoList.Count = 0 Then Return
+        TakeLast(dgv, RedoList, UndoList)
+    End Sub
+
+    ''' <summary>The table takes the last state of Source; the state it had goes to Keep.</summary>
+    Private Sub TakeLast(dgv As DataGridView, Source As List(Of String()), Keep As List(Of String()))
+        If Source.Count = 0 Then Return
         Dim row As Integer = SelectionPosition
-        UndoList.Add(Snapshot(dgv))
-        Fill(dgv, RedoList(RedoList.Count - 1))
-        RedoList.RemoveAt(RedoList.Count - 1)
+        Keep.Add(Snapshot(dgv))
+        Fill(dgv, Source(Source.Count - 1))
+        Source.RemoveAt(Source.Count - 1)
         AfterChange(row)
     End Sub
 
