@@ -38,7 +38,8 @@ Partial Public Class CalibrationForm
         Me.AxisA = AxisA
         Me.AltimeterInput = AltimeterInput
         CamID = CamNum
-        C_NdividualImage1.TextStr = CamNum.ToString()
+        ' The image control names its camera by the number from 1, as the program editor does.
+        C_NdividualImage1.TextStr = (CamNum + 1).ToString()
         ' The calibration jobs (.3.vb) read the same values under their own names.
         wOtJvy2MWH = ID : kZBJ7wFCcp = CamNum : qxcJU6XlcE = AltimeterInput
         pwqJJpTyVR = AxisX : frqJselehj = AxisY : ftXJQXKXSC = AxisZ : u41JYYxejN = AxisC : qPBJruuSmt = AxisA

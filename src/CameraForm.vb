@@ -1,7 +1,8 @@
 Namespace PLCAP
 ''' <summary>
 ''' Camera settings, opened from the program editor: per camera the pixel of the optical axis
-''' (OrgX, OrgY) and the size of one pixel in µm (Ratio), edited in place in Camera's tables.
+''' (OrgX, OrgY) and the size of one pixel in µm (Ratio), edited in place in Camera's tables and
+''' kept in Sys.ini.
 ''' </summary>
 Public Class CameraForm
     Inherits Form
@@ -28,13 +29,16 @@ Public Class CameraForm
 
     Private Sub Table_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles Table.CellValueChanged
         If e.RowIndex < 0 OrElse e.ColumnIndex < 1 Then Return
+        Dim Kept As Double() = {Camera.OrgX, Camera.OrgY, Camera.Ratio}(e.ColumnIndex - 1)
+        Dim Cell As DataGridViewCell = Table.Rows(e.RowIndex).Cells(e.ColumnIndex)
         Dim v As Double
-        If Not Double.TryParse(CStr(Table.Rows(e.RowIndex).Cells(e.ColumnIndex).Value), v) Then Return
-        Select Case e.ColumnIndex
-            Case 1 : Camera.OrgX(e.RowIndex) = v
-            Case 2 : Camera.OrgY(e.RowIndex) = v
-            Case 3 : Camera.Ratio(e.RowIndex) = v
-        End Select
+        If Not Double.TryParse(CStr(Cell.Value), v) Then
+            ' A refused entry shows the kept value again.
+            Cell.Value = Kept(e.RowIndex)
+            Return
+        End If
+        Kept(e.RowIndex) = v
+        SetINI("Camera" & e.RowIndex, Table.Columns(e.ColumnIndex).Name, CStr(v), IniFilePath)
     End Sub
 
 End Class

@@ -232,9 +232,9 @@ Partial Public Class DisControl
 #End Region
 
 #Region "数据保存"
-    ''' <summary>File of the program of station EditNum of head iDMC (one step line per line).</summary>
+    ''' <summary>File of the program of station EditNum of head iDMC for the current product (one step line per line).</summary>
     Public Shared Function ProgramFile(iDMC As Integer, EditNum As Integer) As String
-        Return IO.Path.Combine(Sys_Dir, "Program", iDMC & "_" & EditNum & ".txt")
+        Return IO.Path.Combine(Sys_Dir, "Program", PlcController.CurrentProductName, iDMC & "_" & EditNum & ".txt")
     End Function
 
     ''' <summary>Saves the table as the program of the current station of head iDMC (default: this head).</summary>

@@ -33,7 +33,22 @@ Public Class MainForm
         PlcController.CurrentProductName = GetINI("Product", "Name", "1", IniFilePath)
         Editor = New DisControl With {.Dock = DockStyle.Fill, .Dispenser = PlcController.Dis(0),
             .Auto_Type = [Enum].Parse(GetType(DisControl.Type), GetINI("Product", "AutoType", "Null", IniFilePath)),
-            .EditStr = [Enum].GetValues(GetType(Dispensing.DJ_Type)).Cast(Of Dispensing.DJ_Type).Where(Function(t) t >= 0).ToList}
+            .EditStr = [Enum].GetValues(GetType(Dispensing.DJ_Type)).Cast(Of Dispensing.DJ_Type).Where(Function(t) t >= 0).ToList,
+            .CopyStr = PlcController.Dis.Skip(1).Select(Function(Head) CUInt(Head.iDMC)).ToList}
+        ' The automatic path's defaults: section Default of Sys.ini, a key per field.
+        Dim Defaults As ValueType = Editor.DefaultValue
+        For Each Field In GetType(DisControl.My_Default).GetFields.Where(Function(f) Not f.FieldType.IsEnum)
+            Field.SetValue(Defaults, Convert.ChangeType(Val(GetINI("Default", Field.Name,
+                If(Field.Name = "DotMaxWidth", "1", If(Field.Name = "DotMaxWidthFailover", "0.3", "0")), IniFilePath)), Field.FieldType))
+        Next
+        Editor.DefaultValue = Defaults
+        ' The product's vision, AOI, IC and FPC switches: section Product_<Name> of Sys.ini.
+        Dim Product As String = "Product_" & PlcController.CurrentProductName
+        Editor.Vision_EN = CBool(GetINI(Product, "Vision_EN", "False", IniFilePath))
+        Editor.AOI_EN = CBool(GetINI(Product, "AOI_EN", "False", IniFilePath))
+        Editor.IC_EN = CBool(GetINI(Product, "IC_EN", "False", IniFilePath))
+        Editor.FPC_EN = CBool(GetINI(Product, "FPC_EN", "False", IniFilePath))
+        Editor.UDNegative_EN = CBool(GetINI(Product, "UDNegative_EN", "False", IniFilePath))
         Pages.TabPages.Add("Editor", If(Language.SysLanguage = Language.LanguageEnum.英文, "Program", "点胶程序"))
         Pages.TabPages("Editor").Controls.Add(Editor)
         Controls.Add(Pages)

@@ -9,23 +9,35 @@ Partial Public Class PlcController
 
     Private Shared _Dis As Dispensing()
 
-    ''' <summary>
-    ''' The dispensers by head number (iDMC). Head 0 drives the card's axes 0, 1 and 2 as X, Y and Z;
-    ''' made when first asked for, after the start has run the controller.
-    ''' </summary>
+    ''' <summary>The dispensers by head number (iDMC); made by MakeHeads when first asked for.</summary>
     Public Shared ReadOnly Property Dis As Dispensing()
         Get
-            If _Dis Is Nothing Then
-                Dim Head As New Dispensing With {.iDMC = 0}
-                Dim Axes = Wmx_ControlerBase.Card.Axis
-                If Axes.Count > 2 Then
-                    Head.AxisX = Axes(0) : Head.AxisY = Axes(1) : Head.AxisZ = Axes(2)
-                End If
-                _Dis = {Head}
-            End If
+            If _Dis Is Nothing Then MakeHeads()
             Return _Dis
         End Get
     End Property
+
+    ''' <summary>
+    ''' Makes the dispensers from Sys.ini, section Dispensing: Heads heads (default 1), each with
+    ''' Stations stations (default 1). Head i drives the card's axes 3i, 3i+1 and 3i+2 as X, Y and
+    ''' Z where the card has them, and looks through camera i. The start calls it after it has run
+    ''' the controller.
+    ''' </summary>
+    Public Shared Sub MakeHeads()
+        Dim Heads(Math.Max(1, CInt(Val(GetINI("Dispensing", "Heads", "1", IniFilePath)))) - 1) As Dispensing
+        Dim Axes = Wmx_ControlerBase.Card.Axis
+        For i As Integer = 0 To Heads.Length - 1
+            Heads(i) = New Dispensing With {.iDMC = i, .SubNo = Math.Max(1, CInt(Val(GetINI("Dispensing", "Stations", "1", IniFilePath))))}
+            If Axes.Count > 3 * i + 2 Then
+                Heads(i).AxisX = Axes(3 * i) : Heads(i).AxisY = Axes(3 * i + 1) : Heads(i).AxisZ = Axes(3 * i + 2)
+            End If
+            If i < Cam.cloneobject.visionOperates.Count Then
+                Heads(i).CameraNum = i
+                Heads(i).Camera = Cam.cloneobject.visionOperates(i)
+            End If
+        Next
+        _Dis = Heads
+    End Sub
 
 End Class
 End Namespace

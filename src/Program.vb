@@ -19,8 +19,10 @@ Public Module Program
         If Not [Enum].TryParse(My.Settings.User, Level) Then Level = _User.操作员
         PlcController.User = Level
         Language.SyncLanguage()
-        ' The motion controller, its axes and I/O run before any screen opens (sets PLCRun).
+        ' The motion controller, its axes and I/O run before any screen opens (sets PLCRun); the
+        ' dispensing heads are made on its axes.
         Wmx_ControlerBase.Start()
+        PlcController.MakeHeads()
         Return New MainForm
     End Function
 

@@ -2,12 +2,14 @@
 ' which can't be had here.
 ' - C_NdividualImage: a plain control that shows an image (hWindow_Final1.Image) with a caption
 '   (TextStr, or DefaultText while TextStr is empty) and raises the HALCON-style mouse events in
-'   image pixel coordinates.
+'   image pixel coordinates. While shown, it shows the live image of the camera that TextStr
+'   names by its number from 1 ("Cam1", "1": the first camera of the last VisionCameras made).
 ' - VisionCameras: the camera capture (PLC.Cam.cloneobject.visionOperates(i).CaptureImage(bmp)).
 '   The camera is a device: each VisionOperate hands back a drawn test pattern, a 640 x 480 image of
 '   the table seen from above: a grid and one round dark mark at the table origin. The camera rides
 '   on the gantry: where the mark appears follows axes 0 (X) and 1 (Y) of the simulated WMX3
-'   controller (WMX3ApiCLR.vb), in mm, and the pixel size (Ratio, in µm).
+'   controller (WMX3ApiCLR.vb), in mm, and the pixel size (Ratio, in µm); image X and Y run along
+'   table X and Y.
 Imports HalconDotNet
 
 Namespace QuintinAvision
@@ -24,6 +26,7 @@ Namespace QuintinAvision
         Private ReadOnly Caption As New Label
         Private _TextStr As String = ""
         Private _DefaultText As String = ""
+        Private WithEvents Live As New Timer With {.Interval = 200, .Enabled = True}
 
         Public Property ControlVision As IsVision
 
@@ -34,6 +37,25 @@ Namespace QuintinAvision
             hWindow_Final1.Dock = DockStyle.Fill
             Controls.Add(hWindow_Final1)
             Controls.Add(Caption)
+        End Sub
+
+        ' While shown, the named camera's image is captured anew.
+        Private Sub Live_Tick(sender As Object, e As EventArgs) Handles Live.Tick
+            Dim Digits = System.Text.RegularExpressions.Regex.Match(_TextStr, "\d+$")
+            Dim Cameras = VisionCameras.Last
+            If Not Visible OrElse Not Digits.Success OrElse Cameras Is Nothing Then Return
+            Dim n = CInt(Digits.Value) - 1
+            If n < 0 OrElse n >= Cameras.cloneobject.visionOperates.Count Then Return
+            Dim bmp As Bitmap = Nothing
+            Cameras.cloneobject.visionOperates(n).CaptureImage(bmp)
+            Dim Old = hWindow_Final1.Image
+            hWindow_Final1.Image = bmp
+            Old?.Dispose()
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then Live.Dispose()
+            MyBase.Dispose(disposing)
         End Sub
 
         Public Property DefaultText As String
@@ -149,8 +171,11 @@ Namespace QuintinAvision
     ''' <summary>The cameras (PLC.Cam): cloneobject.visionOperates(i) is camera i.</summary>
     Public Class VisionCameras
         Public ReadOnly cloneobject As New VisionClone
+        ''' <summary>The cameras made last, which the image controls show.</summary>
+        Friend Shared Last As VisionCameras
 
         Public Sub New(count As Integer)
+            Last = Me
             For i As Integer = 0 To count - 1
                 cloneobject.visionOperates.Add(New VisionOperate)
             Next
@@ -175,7 +200,7 @@ Namespace QuintinAvision
             Dim p As New PointF(CSng(Gantry(0).Position), CSng(Gantry(1).Position))
             ' The table origin's mark, seen from the camera: the table moves opposite to the camera.
             Dim mx = ImageWidth / 2 - p.X * 1000 / Ratio
-            Dim my = ImageHeight / 2 + p.Y * 1000 / Ratio
+            Dim my = ImageHeight / 2 - p.Y * 1000 / Ratio
             bmp = New Bitmap(ImageWidth, ImageHeight)
             Using g = Graphics.FromImage(bmp), pen As New Pen(Color.LightGray)
                 g.Clear(Color.White)

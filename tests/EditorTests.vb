@@ -8,9 +8,10 @@ Partial Public Class EditorTests
         Return PlcController.Dis(0)
     End Function
 
-    ''' <summary>Writes a program for head 0, station 0, as the editor keeps it.</summary>
+    ''' <summary>Writes a program for head 0, station 0 of the product in Sys.ini, as the editor keeps it.</summary>
     Private Shared Sub Store(ParamArray steps As Object())
         Wmx_ControlerBase.Start()
+        PlcController.CurrentProductName = GetINI("Product", "Name", "1", IniFilePath)
         Dim f As String = DisControl.ProgramFile(0, 0)
         Directory.CreateDirectory(Path.GetDirectoryName(f))
         File.WriteAllLines(f, steps.Select(Function(s) Dispensing.DJ_GetStr(s, Dis())).ToArray, System.Text.Encoding.UTF8)
@@ -59,7 +60,7 @@ Partial Public Class EditorTests
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
                                    If f.Modal AndAlso seen.Add(f) Then
                                        If f.GetType.Name.Contains("MessageBox") Then
-                                           Dim ok = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK")
+                                           Dim ok = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.DialogResult = DialogResult.Yes OrElse b.Text = "OK" OrElse b.Text = "Yes")
                                            If ok IsNot Nothing Then ok.PerformClick() Else f.Close()
                                        Else
                                            answer(f)
@@ -200,6 +201,66 @@ Partial Public Class EditorTests
         Using main = Open()
             Assert.Equal(kept, Lines(main))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCameraViewShowsTheHeadsCamera_AndADoubleClickOnTheMarkMovesXYThere()
+        Store(Program4())
+        Using main = Open()
+            Dis.AxisX.Move(1, 1000) : Dis.AxisY.Move(0.5, 1000)
+            main.Editor.显示切换.PerformClick()
+            Pump(600)
+            ' The mark is the dark spot inside the (light) camera image; the user double-clicks on it.
+            Dim view = main.Editor.C_NdividualImage1.hWindow_Final1.hWindowControl
+            Dim dark As New List(Of Point), light As New List(Of Point)
+            Using bmp As New Bitmap(view.Width, view.Height)
+                view.DrawToBitmap(bmp, New Rectangle(0, 0, view.Width, view.Height))
+                For y As Integer = 0 To bmp.Height - 1 Step 2
+                    For x As Integer = 0 To bmp.Width - 1 Step 2
+                        If bmp.GetPixel(x, y).GetBrightness < 0.3 Then dark.Add(New Point(x, y)) Else light.Add(New Point(x, y))
+                    Next
+                Next
+            End Using
+            Dim Inside As New Rectangle(light.Min(Function(q) q.X), light.Min(Function(q) q.Y), 0, 0)
+            Inside.Width = light.Max(Function(q) q.X) - Inside.X : Inside.Height = light.Max(Function(q) q.Y) - Inside.Y
+            Dim inner = dark.Where(Function(p) Inside.Contains(p)).ToList
+            GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(view,
+                {New MouseEventArgs(MouseButtons.Left, 2, CInt(inner.Average(Function(p) p.X)), CInt(inner.Average(Function(p) p.Y)), 0)})
+            Dim Until = Now.AddSeconds(5)
+            Do
+                Pump(50)
+            Loop While Dis.Go AndAlso Now < Until
+            Assert.Equal(0.0, Dis.AxisX.Position, 1)
+            Assert.Equal(0.0, Dis.AxisY.Position, 1)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheICPathUsesTheDefaultsFromTheSettings()
+        Store()
+        Panle.ITO_U = 3 : Panle.ITO_D = 0 : Panle.ITO_L = 0 : Panle.ITO_R = 0 : Panle.IC_Count = 0
+        PlcController.DT(10).S = 300
+        Using main = Open("IC_PicoDot")
+            WithDialogs(Sub() main.Editor.自动生成路径.PerformClick(), Sub(f) f.Close())
+            ' DotMaxWidth 1 mm: 3 mm of ITO take three glue bands.
+            Assert.Equal(3, Lines(main).Count(Function(l) TypeOf Dispensing.DJ_SetStr(l, Dis()) Is Dispensing.DJ_GroupLine))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyToWritesTheProgramForTheOtherHead()
+        Store(Program4())
+        SetINI("Dispensing", "Heads", "2", IniFilePath)
+        Try
+            File.Delete(DisControl.ProgramFile(1, 0))
+            Using main = Open()
+                WithDialogs(Sub() main.Editor.复制到.PerformClick(), Sub(f) f.Close())
+                Assert.Equal(Lines(main), File.ReadAllLines(DisControl.ProgramFile(1, 0)))
+                Assert.True(PlcController.Dis(1).UpData)
+            End Using
+        Finally
+            SetINI("Dispensing", "Heads", "1", IniFilePath)
+        End Try
     End Sub
 
     <Fact>
