@@ -21,6 +21,9 @@ Public Class CameraForm
         Table.Columns.Add("OrgY", "OrgY")
         Table.Columns.Add("Ratio", "Ratio")
         Table.Columns(0).ReadOnly = True
+        For c As Integer = 1 To 3
+            Table.Columns(c).ValueType = GetType(Double)
+        Next
         For i As Integer = 0 To Camera.OrgX.Length - 1
             Table.Rows.Add(i + 1, Camera.OrgX(i), Camera.OrgY(i), Camera.Ratio(i))
         Next
@@ -29,16 +32,18 @@ Public Class CameraForm
 
     Private Sub Table_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles Table.CellValueChanged
         If e.RowIndex < 0 OrElse e.ColumnIndex < 1 Then Return
-        Dim Kept As Double() = {Camera.OrgX, Camera.OrgY, Camera.Ratio}(e.ColumnIndex - 1)
-        Dim Cell As DataGridViewCell = Table.Rows(e.RowIndex).Cells(e.ColumnIndex)
-        Dim v As Double
-        If Not Double.TryParse(CStr(Cell.Value), v) Then
-            ' A refused entry shows the kept value again.
-            Cell.Value = Kept(e.RowIndex)
-            Return
-        End If
-        Kept(e.RowIndex) = v
+        Dim v As Double = CDbl(Table.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+        Select Case e.ColumnIndex
+            Case 1 : Camera.OrgX(e.RowIndex) = v
+            Case 2 : Camera.OrgY(e.RowIndex) = v
+            Case 3 : Camera.Ratio(e.RowIndex) = v
+        End Select
         SetINI("Camera" & e.RowIndex, Table.Columns(e.ColumnIndex).Name, CStr(v), IniFilePath)
+    End Sub
+
+    ''' <summary>An entry that is no number is refused: the cell shows the kept value again.</summary>
+    Private Sub Table_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles Table.DataError
+        Table.CancelEdit()
     End Sub
 
 End Class
