@@ -183,8 +183,8 @@ Partial Public Class DJ_Edit_Form
                 Call DJ_Array.EX(Me)
                 DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
-            ' This command closes with OK without calling any EX routine.
             Case CmdStr(26), CmdStrE(26)
+                Call DJ_ArrayEnd.EX(Me)
                 DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Case CmdStr(27), CmdStrE(27)

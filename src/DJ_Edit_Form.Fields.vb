@@ -31,6 +31,23 @@ Partial Public Class DJ_Edit_Form
     End Sub
 
     ''' <summary>
+    ''' The jog pad drives the dispenser's axes: X (and the fast switch), Y and Z, and C and A on its
+    ''' first two extra axes; the buttons of an axis that the dispenser lacks are hidden.
+    ''' </summary>
+    Private Sub JogPad_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If Dispenser Is Nothing Then Exit Sub
+        Dim Pad = {({PlcButton1, PlcButton2, PlcButton7}, Dispenser.AxisX), ({PlcButton3, PlcButton4}, Dispenser.AxisY),
+                   ({PlcButton5, PlcButton6}, Dispenser.AxisZ), ({PlcButton8, PlcButton9}, Dispenser.AxisExt.ElementAtOrDefault(0)),
+                   ({PlcButton10, PlcButton11}, Dispenser.AxisExt.ElementAtOrDefault(1))}
+        For Each Group In Pad
+            For Each Button As PLCButton In Group.Item1
+                Button.Visible = Group.Item2 IsNot Nothing
+                If Group.Item2 IsNot Nothing Then Button.RAddr = Group.Item2.Num : Button.WAddr = Group.Item2.Num
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Button1's caption is the dialog's state (ApplyCommand): the shared dialog starts each
     ''' opening at its first state again.
     ''' </summary>

@@ -709,6 +709,13 @@ Partial Public Class Dispensing
             ShowSlot(f, 1, "阵列号", "Array", S.Num, SlotKind.Num)
         End Sub
 
+        ''' <summary>Writes the boxes into f.Obj as this step.</summary>
+        Public Shared Sub EX(f As DJ_Edit_Form)
+            Dim S As DJ_ArrayEnd = Nothing
+            If TypeOf f.Obj Is DJ_ArrayEnd Then S = f.Obj
+            S.Num = CInt(SlotValue(f, 1))
+            f.Obj = S
+        End Sub
     End Structure
 
     Partial Public Structure DJ_Goto

@@ -111,6 +111,40 @@ Public Class DispensingTests
         Assert.Equal(Line, Dispensing.DJ_GetStr(f.Obj, Dis))
     End Sub
 
+    <Fact>
+    Public Sub AnArrayEndIsCreatedWithItsArrayNumber()
+        Dim Dis As New Dispensing
+        Dim f As DJ_Edit_Form = OpenDialog(Dis, Nothing, DJ_Edit_Form._Option.新增)
+        RunDialog(f, Sub()
+                         f.ComboBox1.SelectedItem = "阵列结束"
+                         f.Button1.PerformClick()
+                         f.MyNumericUpDown1.Value = 2D
+                         f.Button1.PerformClick()
+                     End Sub)
+        Assert.Equal(2, CType(f.Obj, Dispensing.DJ_ArrayEnd).Num)
+    End Sub
+
+    <Fact>
+    Public Sub TheJogPadDrivesTheDispensersAxes()
+        Assert.True(Wmx_ControlerBase.Start())
+        Dim Card = Wmx_ControlerBase.Card
+        Dim Dis As New Dispensing With {.AxisX = Card.Axis(0), .AxisY = Card.Axis(1), .AxisZ = Card.Axis(2)}
+        Dim Before As Double() = {Dis.AxisX.Position, Dis.AxisY.Position}
+        Dim f As DJ_Edit_Form = OpenDialog(Dis, Nothing, DJ_Edit_Form._Option.新增)
+        RunDialog(f, Sub()
+                         Dim Press = Sub(Name As String) GetType(Control).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).
+                             Invoke(f.PlcButton4, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                         Press("OnMouseDown")
+                         Pump(300)
+                         Press("OnMouseUp")
+                         Pump(200)
+                         f.Close()
+                     End Sub)
+        ' Y+ moves Y only.
+        Assert.Equal(Before(0), Dis.AxisX.Position, 3)
+        Assert.True(Dis.AxisY.Position > Before(1) + 0.1)
+    End Sub
+
     ''' <summary>Clicks Button and closes the message box it shows; returns the box's title ("" for none).</summary>
     Private Shared Function ClickAndAnswer(Button As Button) As String
         Dim Title As String = ""
