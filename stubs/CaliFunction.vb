@@ -9,6 +9,8 @@
 '   the mark's table position seen at each pose (through the camera map), and per pose group the
 '   mean table position found.
 ' Images come as a whole image file (BMP bytes) or as raw 32-bit pixels (h * w * 4 bytes).
+' The files the program names by a Windows drive (D:\CalFile2.ini) are kept beside the program,
+' in a folder named after the drive (D/CalFile2.ini), made when needed.
 Imports System.IO
 
 Namespace Kintai.Motion.Calibrations
@@ -46,13 +48,14 @@ Namespace Kintai.Motion.Calibrations
             For i As Integer = 0 To 5
                 lines.Add("M" & i & "=" & fit(i).ToString("R", Globalization.CultureInfo.InvariantCulture))
             Next
-            File.WriteAllLines(CameraDataFile, lines)
+            File.WriteAllLines(LocalPath(CameraDataFile), lines)
             Map = fit
             Return 0
         End Function
 
         ''' <summary>0 when the file holds a camera map (now in use), -1 otherwise.</summary>
         Public Shared Function ReadCameraData(path As String) As Integer
+            path = LocalPath(path)
             If Not File.Exists(path) Then Return -1
             Dim m(5) As Double, found = 0
             For Each line In File.ReadAllLines(path)
@@ -102,8 +105,18 @@ Namespace Kintai.Motion.Calibrations
                 pointY(g) = part.Average(Function(d) d.Item2.Y)
                 lines.Add("P" & g & "=" & pointX(g).ToString("R", Globalization.CultureInfo.InvariantCulture) & "," & pointY(g).ToString("R", Globalization.CultureInfo.InvariantCulture))
             Next
-            File.WriteAllLines(paramPath, lines)
+            File.WriteAllLines(LocalPath(paramPath), lines)
             Return 0
+        End Function
+
+        ''' <summary>Where a file that the program names is kept: a path on a drive (C:\a\b.ini) goes
+        ''' to the folder of the drive's letter beside the program (C/a/b.ini), whose folder is made.</summary>
+        Private Shared Function LocalPath(path As String) As String
+            Dim Drive = System.Text.RegularExpressions.Regex.Match(path, "^([A-Za-z]):[\\/](.*)$")
+            If Not Drive.Success Then Return path
+            Dim Local = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Drive.Groups(1).Value, Drive.Groups(2).Value.Replace("\"c, IO.Path.DirectorySeparatorChar))
+            Directory.CreateDirectory(IO.Path.GetDirectoryName(Local))
+            Return Local
         End Function
 
         ' The mark: the centroid of the dark pixels, if there are some but not too many.

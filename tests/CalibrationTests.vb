@@ -112,7 +112,9 @@ Public Class CalibrationTests
     <Fact>
     Public Sub CameraCalibration_MovesThroughThePoints_AndStoresThePixelMap()
         Dim Main As MainForm = Nothing
-        CaliFunction.CameraDataFile = TempFile(".ini")
+        ' The program names the map file D:\CalFile2.ini; the calibration library keeps it beside the program.
+        Dim MapFile As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "D", "CalFile2.ini")
+        IO.File.Delete(MapFile)
         Using F = OpenScreen(Main), D As New Dialogs
             For Each P In {New PointF(0, 0), New PointF(1, 0), New PointF(0, 1), New PointF(-1, -0.5F)}
                 MoveTo(P.X, P.Y)
@@ -129,10 +131,19 @@ Public Class CalibrationTests
             ' machine position at which the mark (the table origin) sits under the centre.
             Assert.Equal(-1.0, Axis(0).Position, 3)
             Assert.Equal(-0.5, Axis(1).Position, 3)
-            Dim M = IO.File.ReadAllLines(CaliFunction.CameraDataFile).Where(Function(l) l.StartsWith("M")).
+            Dim M = IO.File.ReadAllLines(MapFile).Where(Function(l) l.StartsWith("M")).
                 Select(Function(l) Double.Parse(l.Substring(3), Globalization.CultureInfo.InvariantCulture)).ToArray()
             Assert.Equal(0, M(0) * 320 + M(1) * 240 + M(2), 1)
             Assert.Equal(0, M(3) * 320 + M(4) * 240 + M(5), 1)
+            ' The robot calibration reads the map back and runs its poses (the fewest, no pause).
+            CType(F.Controls.Find("DotCount", True)(0), NumericUpDown).Value = 150
+            CType(F.Controls.Find("Delay", True)(0), NumericUpDown).Value = 0
+            Click(F, "CollectionData")
+            Until = Now.AddSeconds(120)
+            Do While D.Messages.Count < 6 AndAlso Now < Until
+                Pump(50)
+            Loop
+            Assert.Equal("标定完成", D.Messages.Last)
         End Using
         Main.Dispose()
     End Sub
