@@ -25,9 +25,10 @@ Partial Public Class PlcController
     ''' </summary>
     Public Shared Sub MakeHeads()
         Dim Heads(Math.Max(1, CInt(Val(GetINI("Dispensing", "Heads", "1", IniFilePath)))) - 1) As Dispensing
+        Dim Stations As Integer = Math.Max(1, CInt(Val(GetINI("Dispensing", "Stations", "1", IniFilePath))))
         Dim Axes = Wmx_ControlerBase.Card.Axis
         For i As Integer = 0 To Heads.Length - 1
-            Heads(i) = New Dispensing With {.iDMC = i, .SubNo = Math.Max(1, CInt(Val(GetINI("Dispensing", "Stations", "1", IniFilePath))))}
+            Heads(i) = New Dispensing With {.iDMC = i, .SubNo = Stations}
             If Axes.Count > 3 * i + 2 Then
                 Heads(i).AxisX = Axes(3 * i) : Heads(i).AxisY = Axes(3 * i + 1) : Heads(i).AxisZ = Axes(3 * i + 2)
             End If
