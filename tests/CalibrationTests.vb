@@ -138,6 +138,8 @@ Public Class CalibrationTests
             ' The robot calibration reads the map back and runs its poses (the fewest, no pause).
             CType(F.Controls.Find("DotCount", True)(0), NumericUpDown).Value = 150
             CType(F.Controls.Find("Delay", True)(0), NumericUpDown).Value = 0
+            ' The buttons take their enabled state on the screen's next refresh (100 ms).
+            Pump(300)
             Click(F, "CollectionData")
             Until = Now.AddSeconds(120)
             Do While D.Messages.Count < 6 AndAlso Now < Until
