@@ -57,7 +57,10 @@ Partial Public Class CalibrationForm
         TcFJEJxrSj = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
         ' After Await, the code resumes on the UI thread, so the tree colors and controls can be
         ' changed directly.
-        Await TcFJEJxrSj
+        Try
+            Await TcFJEJxrSj
+        Catch
+        End Try
         ''FOR回原点复位树目录颜色
         For FOR_ROOT_NUM_TV As Integer = 0 To TreeView3.Nodes(0).Nodes.Count - 1
             If TreeView3.Nodes(0).Nodes(FOR_ROOT_NUM_TV).BackColor <> SystemColors.Control Then
@@ -66,7 +69,7 @@ Partial Public Class CalibrationForm
         Next
         SetControlsEnabled(True)
 
-        If TcFJEJxrSj.Result = True Then
+        If Not TcFJEJxrSj.IsFaulted AndAlso TcFJEJxrSj.Result = True Then
             MsgBox("标定完成")
         Else
             MsgBox("标定失败,请确认标定点的选取及数据的移动状态是否正常.")
@@ -86,7 +89,10 @@ Partial Public Class CalibrationForm
 
         TabControl2.SelectedIndex = 0
         cNtJ1kLH8J = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
-        Await cNtJ1kLH8J
+        Try
+            Await cNtJ1kLH8J
+        Catch
+        End Try
 
         For FOR_ROOT_NUM_TV As Integer = 0 To TreeView1.Nodes(0).Nodes.Count - 1
             If TreeView1.Nodes(0).Nodes(FOR_ROOT_NUM_TV).BackColor <> SystemColors.Control Then
@@ -95,7 +101,7 @@ Partial Public Class CalibrationForm
         Next
         SetControlsEnabled(True)
 
-        If cNtJ1kLH8J.Result = True Then
+        If Not cNtJ1kLH8J.IsFaulted AndAlso cNtJ1kLH8J.Result = True Then
             MsgBox("")
         Else
             MsgBox("")
@@ -343,8 +349,8 @@ Partial Public Class CalibrationForm
         Public Function Run() As Boolean
             Dim EventObj As New WMX3ApiCLR.EventControl.Event
 
-            ' Trig_Pos is read before the ready check and before any retract to 0, so the travel
-            ' measured at the end counts from this starting position.
+            ' Trig_Pos is read again after any retract to 0, so the travel measured at the end
+            ' counts from where the probe stroke starts.
             Dim Trig_Pos As Double = CaliForm.ftXJQXKXSC.Position
 
             If CaliForm.AxesReady() = False Then
@@ -393,9 +399,10 @@ Partial Public Class CalibrationForm
 
             ' This is a relative move of Distance at velocity 1. It starts only after SetEvent, so
             ' the stop is armed for the whole probe stroke.
+            Trig_Pos = CaliForm.ftXJQXKXSC.Position
             CaliForm.PMove(CaliForm.ftXJQXKXSC, 1, Distance, CaliForm.ftXJQXKXSC.Acc, Module1.Posi_Mode.相对)
 
-            While (CaliForm.ftXJQXKXSC.Err或硬限位触发)
+            While (CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发)
                 Thread.Sleep(100)
             End While
 
@@ -576,6 +583,7 @@ Partial Public Class CalibrationForm
 
                     '机械标定数据采集
                     CaliFunction.GetRobotCaliDataDot(FilePositionArray, ImageBytes, bmp.Height, bmp.Width)
+                    bmp.Dispose()
 
                     '更新任务栏
                     If view.ProgressInvoker Is Nothing Then
@@ -693,6 +701,7 @@ Partial Public Class CalibrationForm
 
                 '相机标定数据采集
                 CaliFunction.GetCameraCaliDataDot(FilePositionArray, ImageBytes, bmp.Height, bmp.Width)
+                bmp.Dispose()
 
                 ''更新任务栏
                 CaliForm.Invoke(New MethodInvoker(AddressOf caM.ph))
