@@ -13,10 +13,11 @@ Namespace PLCAP
 
         Private Sub Btn_Photo_Click(sender As Object, e As EventArgs) Handles Btn_Photo.Click
             Me.TreeView1.Nodes.Clear()
+            TreeView1.Nodes.Add(New TreeNode())
             For q As Integer = 0 To 7
                 Dim newNode As TreeNode = New TreeNode()
                 newNode.Text = "V1:0" + vbTab + "V2:0" + vbTab + "V3:0" + vbTab + "V4:0" + vbTab + "V5:0" + vbTab
-                TreeView1.Nodes.Add(newNode)
+                TreeView1.Nodes(0).Nodes.Add(newNode)
             Next
 
             ListNum = Me.TreeView1.Nodes(0).Nodes.Count - 1
@@ -43,12 +44,12 @@ Namespace PLCAP
                                                   ' appends after entries already in it.
                                                   reVisionPos_List.Add(reVisionPos_new)
                                               Next
-                                              Photo_Process.Text = "图片处理:"
+                                              Photo_Process.Invoke(New MethodInvoker(Sub() Photo_Process.Text = "图片处理:"))
 
                                               For i = 0 To reVisionPos_List.Count - 1
                                                   ' Shows the 1-based position and how many remain
                                                   ' after it: with 8 entries, i = 2 gives "3/5".
-                                                  Photo_Process.Text = "图片处理:" + (i + 1).ToString() + "/" + (reVisionPos_List.Count - i - 1).ToString
+                                                  Photo_Process.Invoke(New MethodInvoker(Sub() Photo_Process.Text = "图片处理:" + (i + 1).ToString() + "/" + (reVisionPos_List.Count - i - 1).ToString))
                                                   ' Invoke waits for the UI thread, so only entry i is
                                                   ' green before its processing starts.
                                                   TreeView1.Invoke(New MethodInvoker(Sub()
@@ -67,11 +68,11 @@ Namespace PLCAP
 
                                                   ' The current index reaches the handler as the text
                                                   ' box text, so the third entry writes "2".
-                                                  Me.mUpCam.Txt_BinaryImg_Min.Text = CType(i, String)
+                                                  Me.mUpCam.Txt_BinaryImg_Min.Invoke(New MethodInvoker(Sub() Me.mUpCam.Txt_BinaryImg_Min.Text = CType(i, String)))
                                                   Me.mUpCam.Method3_Click_2(Method3, e)
 
                                               Next
-                                              Photo_Process.Text = "图片处理:"
+                                              Photo_Process.Invoke(New MethodInvoker(Sub() Photo_Process.Text = "图片处理:"))
 
                                           Catch ex As Exception
                                               ' Any failure ends the whole run, and the remaining
