@@ -56,9 +56,9 @@ Partial Public Class DJControl
         ' Rounding can push the ratio slightly past ±1, which would make Acos return NaN.
         If cospp1 >= 0.99999 Then cospp1 = 0.99999
         If cospp1 <= -0.99999 Then cospp1 = -0.99999
-        Dim ppFirstAngle As Double = Math.Acos(cospp1) / 3.14 * 180
+        Dim ppFirstAngle As Double = Math.Acos(cospp1) / Math.PI * 180
         ' Acos only yields 0..180, so points below the center are mapped into 180..360.
-        If (sinpp1 < -0.05) Then
+        If (sinpp1 < 0) Then
             ppFirstAngle = 360 - ppFirstAngle
         End If
 
@@ -66,8 +66,8 @@ Partial Public Class DJControl
         Dim cospp2 As Double = (thirdPoint.X - XX) / cR
         If cospp2 >= 0.99999 Then cospp2 = 0.99999
         If cospp2 <= -0.99999 Then cospp2 = -0.99999
-        Dim ppThirdAngle As Double = Math.Acos(cospp2) / 3.14 * 180
-        If (sinpp2 < -0.05) Then
+        Dim ppThirdAngle As Double = Math.Acos(cospp2) / Math.PI * 180
+        If (sinpp2 < 0) Then
             ppThirdAngle = 360 - ppThirdAngle
         End If
 
@@ -75,8 +75,8 @@ Partial Public Class DJControl
         Dim cospp3 As Double = (secondPoint.X - XX) / cR
         If cospp3 >= 0.99999 Then cospp3 = 0.99999
         If cospp3 <= -0.99999 Then cospp3 = -0.99999
-        Dim ppSecondAngle As Double = Math.Acos(cospp3) / 3.14 * 180
-        If (sinpp3 < -0.05) Then
+        Dim ppSecondAngle As Double = Math.Acos(cospp3) / Math.PI * 180
+        If (sinpp3 < 0) Then
             ppSecondAngle = 360 - ppSecondAngle
         End If
 
