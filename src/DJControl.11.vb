@@ -78,7 +78,7 @@ Partial Public Class DJControl
                                 ' and its row is kept in Start_line so that array rows can be
                                 ' paired with it.
                                 For j As Integer = 1 To DJStr.Count - 1
-                                    If 1 = TypeOf DJStr(j) Is DJ_ArrayEnd Then
+                                    If TypeOf DJStr(j) Is DJ_ArrayEnd Then
                                         Dim ArrayEnd As DJ_ArrayEnd
                                         ArrayEnd = CType(DJStr(j), DJ_ArrayEnd)
                                         For a As Integer = 0 To ArrayEndList.Count - 1
@@ -96,7 +96,7 @@ Partial Public Class DJControl
                                 ' and each array must find an end row with the same Num; its
                                 ' End_Line is taken from that end's row.
                                 For j As Long = 1 To DJStr.Count - 1
-                                    If 1 = TypeOf DJStr(j) Is DJ_Array Then
+                                    If TypeOf DJStr(j) Is DJ_Array Then
                                         Dim Array As DJ_Array
                                         Array = CType(DJStr(j), DJ_Array)
                                         For l As Integer = 0 To ArrayList.Count - 1
@@ -544,7 +544,7 @@ Partial Public Class DJControl
                                 ' This is the same end-row pre-scan as in the first branch: unique
                                 ' Nums, with the row kept in Start_line.
                                 For j As Integer = 1 To DJStr.Count - 1
-                                    If 1 = TypeOf DJStr(j) Is DJ_ArrayEnd Then
+                                    If TypeOf DJStr(j) Is DJ_ArrayEnd Then
                                         Dim ArrayEnd As DJ_ArrayEnd
                                         ArrayEnd = CType(DJStr(j), DJ_ArrayEnd)
                                         For a As Integer = 0 To ArrayEndList.Count - 1
@@ -559,7 +559,7 @@ Partial Public Class DJControl
                                     End If
                                 Next
                                 For j As Long = 1 To DJStr.Count - 1
-                                    If 1 = TypeOf DJStr(j) Is DJ_Array Then
+                                    If TypeOf DJStr(j) Is DJ_Array Then
                                         Dim Array As DJ_Array
                                         Array = CType(DJStr(j), DJ_Array)
                                         For l As Integer = 0 To ArrayList.Count - 1
