@@ -220,9 +220,12 @@ Partial Public Class DJControl
                 If FRM.ShowDialog() = DialogResult.OK Then
 
                     BeginUpdate(DotTableDataGridView)
-                    Import(DJ_dbDataSet.DJ, FRM.Result)
+                    Try
+                        Import(DJ_dbDataSet.DJ, FRM.Result)
 
-                    EndUpdate(DotTableDataGridView)
+                    Finally
+                        EndUpdate(DotTableDataGridView)
+                    End Try
 
                     ' Only the English setting gets English text; every other language gets
                     ' Chinese.
