@@ -198,7 +198,7 @@ Partial Public Class DJControl
         ' Editing shortcuts work only while this program is in manual mode and the user's level is
         ' at least UserDJ. Enter below needs only the level.
         If PLC.Manual(Dis.ProgramNum) = True And PLC.User >= UserDJ Then
-            If (e.KeyCode And Keys.Control) = Keys.Control Then
+            If (g.KeyData And Keys.Control) = Keys.Control Then
                 Select Case g.KeyCode
 
                     ' Each shortcut checks the Enabled state of its menu item, so the keyboard can
@@ -240,7 +240,7 @@ Partial Public Class DJControl
 
 
 
-            If (e.KeyCode And Keys.Shift) = Keys.Shift Then
+            If (g.KeyData And Keys.Shift) = Keys.Shift Then
                 Select Case g.KeyCode
                     Case Keys.Up
                         If Me.上移.Enabled Then
