@@ -78,10 +78,11 @@ Partial Public Class DJControl
                                 ' it is the next free index while the rows are written.
                                 Dot_Sum = CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
                                 If (CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100)) > DefaultValue.DotMaxWidthFailover * 100 Then Dot_Sum += 1 'Dot_Sum 只有上部分的多点点数 不包括IC区
+                                If Dot_Sum = 0 Then Dot_Sum = 1
 
                                 ' One to three upper rows use fixed heights, and four or more are
-                                ' spaced evenly. A count of 0 falls into Case Else, whose loop
-                                ' runs no times, so the chip row becomes Dot(0).
+                                ' spaced evenly. The count is at least 1 here, matching the one
+                                ' upper row reserved when sizing the array.
                                 Select Case Dot_Sum
                                     ' A single upper row sits halfway down to the first chip. It
                                     ' sets _Ag_Show so the chip row runs back from the right.
@@ -431,6 +432,7 @@ Partial Public Class DJControl
                                 Dot_Sum = 0
                                 Dot_Sum = CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
                                 If (CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100)) > DefaultValue.DotMaxWidthFailover * 100 Then Dot_Sum += 1
+                                If Dot_Sum = 0 Then Dot_Sum = 1
 
                                 Select Case Dot_Sum
                                     Case 1 : Dot(0).Dis_X = -jz.X + DefaultValue.LeftRight_Spare : Dot(0).Dis_Y = -jz.Y + Panle.IC_Y(0) / 2 : Dot(0).Dis_Next_X = Panle.Width - jz.X - DefaultValue.LeftRight_Spare : Dot(0).Dis_Next_Y = -jz.Y + Panle.IC_Y(0) / 2 : _Ag_Show = True
