@@ -161,6 +161,7 @@ Partial Public Class DJControl
 
             For i = 1 To EditClass.Count - 1
                 EditClass(i - 1) = EditClass(i)
+                VisionEditClass(i - 1) = VisionEditClass(i)
             Next
             EditClass(EditClass.Count - 1).Lines = Nothing
 
@@ -179,7 +180,7 @@ Partial Public Class DJControl
         Editibower_Add = True
         ' This fills the after-state at the index the previous call just set. Slots from there
         ' onward are cleared first, so they hold nothing stale.
-        If EditIndex < VisionEditClass.Count - 1 Then
+        If EditIndex <= VisionEditClass.Count - 1 Then
             For i = EditIndex To VisionEditClass.Count - 1
                 VisionEditClass(i) = Nothing
             Next
