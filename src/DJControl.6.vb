@@ -50,12 +50,12 @@ Partial Class DJControl
                 ' of row indexes. They are then set back to their index after the new row is in
                 ' place. Example: inserting at position 2 of 5 rows gives rows 2..4 NO
                 ' 10002..10004, then rows 2..5 NO 2..5.
-                For i As Integer = DJBindingSource.Position To DJBindingSource.Count - 1
+                For i As Integer = Math.Max(DJBindingSource.Position, 0) To DJBindingSource.Count - 1
                     DJ_dbDataSet.DJ.Rows(i)("NO") = 10000 + i
                 Next
                 UpdateTable()
-                DJ_dbDataSet.DJ.Rows.InsertAt(newline, DJBindingSource.Position)
-                For i As Integer = DJBindingSource.Position To DJBindingSource.Count - 1
+                DJ_dbDataSet.DJ.Rows.InsertAt(newline, Math.Max(DJBindingSource.Position, 0))
+                For i As Integer = Math.Max(DJBindingSource.Position, 0) To DJBindingSource.Count - 1
                     DJ_dbDataSet.DJ.Rows(i)("NO") = i
                 Next
                 UpdateTable()
@@ -74,12 +74,12 @@ Partial Class DJControl
             Dim newline As DJDataSet.DJRow = DJ_dbDataSet.DJ.NewRow
             newline.ID = DJBindingSource.Position
             newline.Command = Me.U7rvMcKPp3
-            For i As Integer = DJBindingSource.Position To DJBindingSource.Count - 1
+            For i As Integer = Math.Max(DJBindingSource.Position, 0) To DJBindingSource.Count - 1
                 DJ_dbDataSet.DJ.Rows(i)("NO") = 10000 + i
             Next
             UpdateTable()
-            DJ_dbDataSet.DJ.Rows.InsertAt(newline, DJBindingSource.Position)
-            For i As Integer = DJBindingSource.Position To DJBindingSource.Count - 1
+            DJ_dbDataSet.DJ.Rows.InsertAt(newline, Math.Max(DJBindingSource.Position, 0))
+            For i As Integer = Math.Max(DJBindingSource.Position, 0) To DJBindingSource.Count - 1
                 DJ_dbDataSet.DJ.Rows(i)("NO") = i
             Next
             UpdateTable()
@@ -201,8 +201,9 @@ Partial Class DJControl
                                     Me.DotTableDataGridView.Rows.RemoveAt(DJBindingSource.Position)
                                 Next
                             Else
+                                Dim k As Integer = DJBindingSource.Position - n + 1
                                 For i As Integer = 0 To Me.DotTableDataGridView.SelectedRows.Count - 1
-                                    Me.DotTableDataGridView.Rows.RemoveAt((DJBindingSource.Position - Me.DotTableDataGridView.SelectedRows.Count) - 1)
+                                    Me.DotTableDataGridView.Rows.RemoveAt(k)
                                 Next
                             End If
 
@@ -232,8 +233,9 @@ Partial Class DJControl
                                     Me.DotTableDataGridView.Rows.RemoveAt(DJBindingSource.Position)
                                 Next
                             Else
+                                Dim k As Integer = DJBindingSource.Position - n + 1
                                 For i As Integer = 0 To Me.DotTableDataGridView.SelectedRows.Count - 1
-                                    Me.DotTableDataGridView.Rows.RemoveAt((DJBindingSource.Position - Me.DotTableDataGridView.SelectedRows.Count) - 1)
+                                    Me.DotTableDataGridView.Rows.RemoveAt(k)
                                 Next
                             End If
 
