@@ -42,9 +42,9 @@ Partial Public Class DJControl
                     Continue For
                 End If
                 pc = ImageViewer1.Roi.Item(k).Shape
-                ' The step text is parsed once, from the first ROI, and later points keep editing
-                ' that same object.
-                If k = 0 Then
+                ' The step text is parsed once, from the first point ROI, and later points keep
+                ' editing that same object.
+                If o Is Nothing Then
                     o = Dispensing.DJ_SetStr(DJ_dbDataSet.DJ.Rows(CurrentEdit().Position).Item("数据"), Dis)
                 End If
 
@@ -244,6 +244,7 @@ Partial Public Class DJControl
             PLC.Dis(e).UpDate = True
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         End Try
 
     End Sub
