@@ -77,7 +77,7 @@ Partial Public Class DJControl
             If FPC_EN And (Panle.FPC_Count > 0) Then
                 For i = 0 To Panle.FPC_Count - 1
                     ' FPC_Y is the lower edge; the box extends FPC_Length upward from it.
-                    Rec = New Vision.RectangleContour((Panle.FPC_X(i) + jz.X) * 实际比例, (Panle.FPC_Y(i) - Panle.FPC_Length(i)) * 实际比例, Panle.FPC_Width(i) * 实际比例, Panle.FPC_Length(i) * 实际比例)
+                    Rec = New Vision.RectangleContour((Panle.FPC_X(i) + jz.X) * 实际比例, (Panle.FPC_Y(i) - Panle.FPC_Length(i) + jz.Y) * 实际比例, Panle.FPC_Width(i) * 实际比例, Panle.FPC_Length(i) * 实际比例)
                     mImageViewer1.Image.Overlays.Default.AddRectangle(Rec, Vision.Rgb32Value.YellowColor, Vision.Overlay.DrawingMode.Persistent)
                 Next
             End If
@@ -563,11 +563,9 @@ Partial Public Class DJControl
                                         End If
                                     Next
                                 Case Annular_Type.圆弧
-                                    ' The loop runs Count + 1 times, so the last arc repeats the
-                                    ' first one a full turn later. Each arc spans Angle degrees on
-                                    ' either side of its division point and passes through that
-                                    ' point.
-                                    For A As Integer = 0 To DJ_A.Count
+                                    ' Each arc spans Angle degrees on either side of its division
+                                    ' point and passes through that point.
+                                    For A As Integer = 0 To DJ_A.Count - 1
                                         LPA1.X = ((DJ_A.Radius * Math.Cos(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI) - DJ_A.Angle / (180 / Math.PI))) + jz.X) * 实际比例
                                         LPA1.Y = ((DJ_A.Radius * Math.Sin(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI) - DJ_A.Angle / (180 / Math.PI))) + jz.Y) * 实际比例
                                         LPA2.X = ((DJ_A.Radius * Math.Cos(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI))) + jz.X) * 实际比例
@@ -581,10 +579,9 @@ Partial Public Class DJControl
                                         End If
                                     Next
                                 Case Annular_Type.直线
-                                    For A As Integer = 0 To DJ_A.Count
+                                    For A As Integer = 0 To DJ_A.Count - 1
                                         ' Each chord joins the points Angle degrees on either side
-                                        ' of the division point. This loop also runs Count + 1
-                                        ' times.
+                                        ' of the division point.
                                         LPA1.X = ((DJ_A.Radius * Math.Cos(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI) - DJ_A.Angle / (180 / Math.PI))) + jz.X) * 实际比例
                                         LPA1.Y = ((DJ_A.Radius * Math.Sin(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI) - DJ_A.Angle / (180 / Math.PI))) + jz.Y) * 实际比例
                                         LPA2.X = ((DJ_A.Radius * Math.Cos(Math.PI * 2 / DJ_A.Count * A + DJ_A.OffsetAngle / (180 / Math.PI) + DJ_A.Angle / (180 / Math.PI))) + jz.X) * 实际比例
