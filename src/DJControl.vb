@@ -55,8 +55,8 @@ Partial Public Class DJControl
     ''' cursor, not only this control. No ABSOLUTE flag is declared here, so with MOUSEEVENTF_MOVE
     ''' the dx and dy values are relative motion, not screen coordinates.
     ''' </summary>
-    Public Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Long, ByVal dx As Long, _
-            ByVal dy As Long, ByVal cButtons As Long, ByVal dwExtraInfo As Long)
+    Public Declare Sub mouse_event Lib "user32" (ByVal dwFlags As Integer, ByVal dx As Integer, _
+            ByVal dy As Integer, ByVal cButtons As Integer, ByVal dwExtraInfo As Integer)
 
     'UserControl 重写 Dispose，以清理组件列表。
     <System.Diagnostics.DebuggerNonUserCode()> _
