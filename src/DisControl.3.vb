@@ -75,10 +75,14 @@ Partial Public Class DisControl
                                     Count += (Panle.IC_Count + 1)
                                     Point = Count
                                 Else
-                                    ' When IC_Y(0) is not above DotMaxWidth, no band count is
-                                    ' taken from IC_Y(0) here. IC_Count + 2 entries are reserved
-                                    ' instead.
-                                    Count += (Panle.IC_Count + 2)
+                                    ' When IC_Y(0) is not above DotMaxWidth, the same rule gives
+                                    ' at most one band above the chips, and IC_Count + 1 entries
+                                    ' follow for the chip row.
+                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
+                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
+                                        Count += 1
+                                    End If
+                                    Count += (Panle.IC_Count + 1)
                                     Point = Count
                                 End If
 
@@ -712,7 +716,11 @@ Partial Public Class DisControl
                                     Count += (Panle.IC_Count + 1)
                                     Point = Count
                                 Else
-                                    Count += (Panle.IC_Count + 2)
+                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
+                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
+                                        Count += 1
+                                    End If
+                                    Count += (Panle.IC_Count + 1)
                                     Point = Count
                                 End If
 

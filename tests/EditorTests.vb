@@ -248,6 +248,21 @@ Partial Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub AChipCloserToTheTopThanTheFailover_GetsNoBandAbove_AndNoBandIsLost()
+        Store()
+        Panle.ITO_U = 5 : Panle.ITO_D = 0 : Panle.ITO_L = 0 : Panle.ITO_R = 0 : Panle.IC_Count = 1
+        Panle.IC_X(0) = 40 : Panle.IC_Y(0) = 0.2 : Panle.IC_Width(0) = 20 : Panle.IC_Height(0) = 1
+        PlcController.DT(10).S = 300
+        Using main = Open("IC_PicoDot")
+            WithDialogs(Sub() main.Editor.自动生成路径.PerformClick(), Sub(f) f.Close())
+            Dim Bands = Lines(main).Select(Function(l) Dispensing.DJ_SetStr(l, Dis())).OfType(Of Dispensing.DJ_GroupLine).ToArray
+            ' Two segments beside the chip, then 3.8 mm below it take four bands.
+            Assert.Equal(6, Bands.Length)
+            Assert.DoesNotContain(Bands, Function(b) b.START_X = 0 AndAlso b.END_X = 0)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CopyToWritesTheProgramForTheOtherHead()
         Store(Program4())
         SetINI("Dispensing", "Heads", "2", IniFilePath)
