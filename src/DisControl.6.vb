@@ -84,7 +84,7 @@ Partial Public Class DisControl
                 For j As Integer = 0 To Panle.FPC_Count - 1
                     ' The top edge is FPC_Y − FPC_Length, so the area reaches FPC_Length upward
                     ' from FPC_Y.
-                    Dim rectangleContour1 As New Vision.RectangleContour(CSng((Panle.FPC_X(j) + Offset.X) * PanelScale), CSng((Panle.FPC_Y(j) - Panle.FPC_Length(j)) * PanelScale), CSng(Panle.FPC_Width(j) * PanelScale), CSng(Panle.FPC_Length(j) * PanelScale))
+                    Dim rectangleContour1 As New Vision.RectangleContour(CSng((Panle.FPC_X(j) + Offset.X) * PanelScale), CSng((Panle.FPC_Y(j) + Offset.Y - Panle.FPC_Length(j)) * PanelScale), CSng(Panle.FPC_Width(j) * PanelScale), CSng(Panle.FPC_Length(j) * PanelScale))
                     viewer.Image.Overlays.Default.AddRectangle(rectangleContour1, Vision.Module1.Rgb32Value.YellowColor, Overlay.DrawingMode.Opaque)
                 Next
             End If
@@ -674,7 +674,7 @@ Partial Public Class DisControl
                                         End If
                                     Next
                                 Case Annular_Type.圆弧
-                                    For j = 0 To DJ_Annular.Count
+                                    For j = 0 To DJ_Annular.Count - 1
                                         ' Each arc spans Angle degrees on either side of its
                                         ' station: it starts at station − Angle, passes the
                                         ' station and ends at station + Angle.
@@ -695,7 +695,7 @@ Partial Public Class DisControl
                                         End If
                                     Next
                                 Case Annular_Type.直线
-                                    For j = 0 To DJ_Annular.Count
+                                    For j = 0 To DJ_Annular.Count - 1
                                         ' Each chord joins the points Angle degrees before and
                                         ' after its station. With Angle 10 and a station at 90
                                         ' degrees it runs from 80 to 100 degrees on the Radius
