@@ -55,10 +55,10 @@ Partial Public Class DisControl
             If (Sa <= -0.99999) Then
                 Sa = -0.99999
             End If
-            a = Math.Acos(Sa) / 3.14 * 180
-            ' Acos alone only yields 0..180 degrees; a sine below -0.05 mirrors the angle so it
+            a = Math.Acos(Sa) / Math.PI * 180
+            ' Acos alone only yields 0..180 degrees; a negative sine mirrors the angle so it
             ' covers 0..360.
-            If (Sheta < -0.05) Then
+            If (Sheta < 0) Then
                 a = 360 - a
             End If
 
@@ -71,8 +71,8 @@ Partial Public Class DisControl
             If (Sa <= -0.99999) Then
                 Sa = -0.99999
             End If
-            B = Math.Acos(Sa) / 3.14 * 180
-            If (Sheta < -0.05) Then
+            B = Math.Acos(Sa) / Math.PI * 180
+            If (Sheta < 0) Then
                 B = 360 - B
             End If
 
@@ -86,8 +86,8 @@ Partial Public Class DisControl
             If (Sa <= -0.99999) Then
                 Sa = -0.99999
             End If
-            C = Math.Acos(Sa) / 3.14 * 180
-            If (Sheta < -0.05) Then
+            C = Math.Acos(Sa) / Math.PI * 180
+            If (Sheta < 0) Then
                 C = 360 - C
             End If
             Dim C1 As Double
