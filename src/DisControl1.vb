@@ -421,6 +421,7 @@ Partial Public Class DisControl
             PlcController.Dis(iDMC).UpData = True
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         End Try
     End Sub
 

@@ -52,14 +52,16 @@ Partial Public Class EditorTests
         Pump(250)
     End Sub
 
-    ''' <summary>Answers the dialogs that a click opens: the given action on each new form, OK on message boxes.</summary>
-    Private Shared Sub WithDialogs(click As Action, answer As Action(Of Form))
+    ''' <summary>Answers the dialogs that a click opens: the given action on each new form, OK on message boxes
+    ''' (their texts go to shown).</summary>
+    Private Shared Sub WithDialogs(click As Action, answer As Action(Of Form), Optional shown As List(Of String) = Nothing)
         Dim seen As New HashSet(Of Form)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
                                    If f.Modal AndAlso seen.Add(f) Then
                                        If f.GetType.Name.Contains("MessageBox") Then
+                                           shown?.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                                            Dim ok = AllControls(f).OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK OrElse b.DialogResult = DialogResult.Yes OrElse b.Text = "OK" OrElse b.Text = "Yes")
                                            If ok IsNot Nothing Then ok.PerformClick() Else f.Close()
                                        Else
@@ -274,6 +276,26 @@ Partial Public Class EditorTests
                 Assert.True(PlcController.Dis(1).UpData)
             End Using
         Finally
+            SetINI("Dispensing", "Heads", "1", IniFilePath)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopyToAHeadWhoseFileCannotBeWritten_DoesNotSayItIsDone()
+        Store(Program4())
+        SetINI("Dispensing", "Heads", "2", IniFilePath)
+        Dim target As String = DisControl.ProgramFile(1, 0)
+        Try
+            File.Delete(target)
+            Directory.CreateDirectory(target)
+            Using main = Open()
+                Dim shown As New List(Of String)
+                WithDialogs(Sub() main.Editor.复制到.PerformClick(), Sub(f) f.Close(), shown)
+                Assert.Contains("文件复制到 1 ,确定操作？", shown)
+                Assert.DoesNotContain("复制 完成！", shown)
+            End Using
+        Finally
+            Directory.Delete(target)
             SetINI("Dispensing", "Heads", "1", IniFilePath)
         End Try
     End Sub
