@@ -15,13 +15,15 @@ Public Class DispensingXY
     Public ReadOnly DmcId As Integer
     Private ReadOnly PathCommandPoint As List(Of AdvMotion.PathIntplLookaheadCommandPoint)
     ''' <summary>
-    ''' This is Shared, so each new instance replaces it for every instance, and Close disposes the
-    ''' one they all use.
+    ''' This is Shared, so all instances use one object, and it is disposed when the last open
+    ''' instance closes.
     ''' </summary>
     Public Shared Property AdvancedMotion As AdvancedMotion
+    Private Shared InstanceCount As Integer
 
     Sub New(AxisX As Wmx_Axis, AxisY As Wmx_Axis, iDMC As Integer)
-        AdvancedMotion = New AdvancedMotion(Wmx3Lib)
+        If AdvancedMotion Is Nothing Then AdvancedMotion = New AdvancedMotion(Wmx3Lib)
+        InstanceCount += 1
         Me.AxisX = AxisX
         Me.AxisY = AxisY
         Me.DmcId = iDMC
@@ -45,7 +47,12 @@ Public Class DispensingXY
 
     Public Sub Close()
         ClearPath()
-        AdvancedMotion.Dispose()
+        InstanceCount -= 1
+        If InstanceCount <= 0 Then
+            InstanceCount = 0
+            AdvancedMotion.Dispose()
+            AdvancedMotion = Nothing
+        End If
     End Sub
 
     Public Function Curve_Param(Optional MaxVel As Double = 0) As Boolean
@@ -58,7 +65,7 @@ Public Class DispensingXY
         Loop
         ' This drops every point queued so far, so call Curve_Param before queuing segments.
         ClearPath()
-        config.AxisCount = 3
+        config.AxisCount = 2
         config.Axis(0) = AxisX.Num
         config.Axis(1) = AxisY.Num
         config.AccLimit(0) = AxisX.Acc
