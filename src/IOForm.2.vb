@@ -29,57 +29,57 @@ Partial Public Class IOForm
                         BitLamp(i).Addr = (BitAddr + (i / 100))
                         ' "0#" always writes two digits, so the caption's bit part matches the
                         ' hundredths in Addr: bit 5 shows as ".05".
-                        BitLamp(i).OffShowText = "X" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "X" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "X" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "X" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 1 'Y
                         Bit_Label.Text = "变址：" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.Y
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "Y" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "Y" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "Y" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "Y" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 2 'R
                         Bit_Label.Text = "变址：" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.R
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "R" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "R" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "R" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "R" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 3 'H
                         Bit_Label.Text = "变址：" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.HR
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "H" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "H" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "H" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "H" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 4 'S
                         Bit_Label.Text = "变址：" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.S
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "S" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "S" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "S" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "S" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 5 'L
                         Bit_Label.Text = "变址：" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.L
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "L" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "L" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "L" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "L" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 6 'DT
                         Bit_Label.Text = "DT" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.DT
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "DT" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "DT" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "DT" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "DT" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                     Case 7 'LW
                         Bit_Label.Text = "LW" & BitAddr
                         BitLamp(i).Type = Module1.Bit_Type.LW
                         BitLamp(i).Addr = (BitAddr + (i / 100))
-                        BitLamp(i).OffShowText = "LW" & Format(BitAddr, "##") & "." & Format(i, "0#")
-                        BitLamp(i).OnShowText = "LW" & Format(BitAddr, "##") & "." & Format(i, "0#")
+                        BitLamp(i).OffShowText = "LW" & Format(BitAddr, "0") & "." & Format(i, "0#")
+                        BitLamp(i).OnShowText = "LW" & Format(BitAddr, "0") & "." & Format(i, "0#")
                         Bit_Remarks(i).Text = db.Remarks(BitLamp(i).Type, BitLamp(i).Addr)
                 End Select
             Next
@@ -131,42 +131,42 @@ Partial Public Class IOForm
             For i = 0 To 15
                 Select Case ComboBox2.SelectedIndex
                     Case 0 'WX
-                        DT_(i).Text = "WX" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WX" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.InputWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 1 'WY
-                        DT_(i).Text = "WY" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WY" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.OutputWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 2 'WR
-                        DT_(i).Text = "WR" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WR" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.InternalRelayWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 3 'WHR
-                        DT_(i).Text = "WHR" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WHR" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.HoldingRegisterWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 4 'WS
-                        DT_(i).Text = "WS" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WS" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.SystemWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 5 'WL
-                        DT_(i).Text = "WL" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "WL" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.LinkRelayWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 6 'DT
-                        DT_(i).Text = "DT" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "DT" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.DataRegister
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
                     Case 7 'LW
-                        DT_(i).Text = "LW" & Format(RegAddr + i, "###")
+                        DT_(i).Text = "LW" & Format(RegAddr + i, "0")
                         DT_Lamp(i).Addr = (RegAddr + i)
                         DT_Lamp(i).Type = Module1.Data_Type.LinkRegisterWord
                         DT_Remarks(i).Text = db.Remarks(DT_Lamp(i).Type, DT_Lamp(i).Addr)
@@ -196,8 +196,8 @@ Partial Public Class IOForm
                 Case 0
                     For i = 0 To 15
                         TC_(i).Type = Module1.Bit_Type.T
-                        TC_(i).OffShowText = "T" & Format(TC_Addr + i, "###")
-                        TC_(i).OnShowText = "T" & Format(TC_Addr + i, "###")
+                        TC_(i).OffShowText = "T" & Format(TC_Addr + i, "0")
+                        TC_(i).OnShowText = "T" & Format(TC_Addr + i, "0")
                         TC_(i).Addr = TC_Addr + i
                         TCS_Lamp(i).Addr = TC_Addr + i
                         TCS_Lamp(i).Type = Module1.Data_Type.TimerSetValue
@@ -210,8 +210,8 @@ Partial Public Class IOForm
                 Case 1
                     For i = 0 To 15
                         TC_(i).Type = Module1.Bit_Type.CT
-                        TC_(i).OffShowText = "C" & Format(TC_Addr + i, "###")
-                        TC_(i).OnShowText = "C" & Format(TC_Addr + i, "###")
+                        TC_(i).OffShowText = "C" & Format(TC_Addr + i, "0")
+                        TC_(i).OnShowText = "C" & Format(TC_Addr + i, "0")
                         TC_(i).Addr = TC_Addr + i
                         TCS_Lamp(i).Addr = TC_Addr + i
                         TCS_Lamp(i).Type = Module1.Data_Type.CounterSetValue

@@ -72,7 +72,7 @@ Public Class IOMonitorTests
         Pump(300)
         Dim Lamp = DirectCast(Cell(F, "TableLayoutPanel1", 0, 4), PLCLamp1)
         Assert.Equal(Color.Lime, Lamp.BackColor)
-        Assert.Equal("Y.03", Lamp.Text)
+        Assert.Equal("Y0.03", Lamp.Text)
         Assert.Equal(Color.DarkGray, Cell(F, "TableLayoutPanel1", 0, 3).BackColor)
         PlcController.Bit(Bit_Type.Y, 0.03) = False
     End Sub
