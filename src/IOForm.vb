@@ -37,8 +37,8 @@ Partial Public Class IOForm
 
     Private Sub IOForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not DesignMode Then
-            ' Close does not return early, so the rest of this block still runs after it.
-            If Not PLCRun Then Close()
+            ' Close does not return early, so Return follows it to skip the rest of this block.
+            If Not PLCRun Then Close() : Return
 
             Dim db As New IoRemarkLookup("D", 1)
             Try
