@@ -35,7 +35,7 @@ Partial Public Class IoBase_db
                                 ' text already saved in the other language on this row is kept.
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 ' The argument order for Add differs between the English and
                                 ' other-language branches. Keep each call as it is when changing
@@ -46,7 +46,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.X.ToString(), Remarks, Explain, "", "")
                             End If
@@ -62,7 +62,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString(), "", Remarks, Explain, "")
                             End If
@@ -70,7 +70,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString(), Remarks, Explain, "", "")
                             End If
@@ -84,7 +84,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString(), "", Remarks, Explain, "")
                             End If
@@ -92,7 +92,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString(), Remarks, Explain, "", "")
                             End If
@@ -106,7 +106,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString(), "", Remarks, Explain, "")
                             End If
@@ -114,7 +114,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString(), Remarks, Explain, "", "")
                             End If
@@ -128,7 +128,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString(), "", Remarks, Explain, "")
                             End If
@@ -136,7 +136,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString(), Remarks, Explain, "", "")
                             End If
@@ -150,7 +150,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString(), "", Remarks, Explain, "")
                             End If
@@ -158,7 +158,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString(), Remarks, Explain, "", "")
                             End If
@@ -172,7 +172,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString(), "", Remarks, Explain, "")
                             End If
@@ -180,7 +180,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString(), Remarks, Explain, "", "")
                             End If
@@ -194,7 +194,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString(), "", Remarks, Explain, "")
                             End If
@@ -202,7 +202,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString(), Remarks, Explain, "", "")
                             End If
@@ -221,7 +221,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 ' New timer rows are also stored as "T", which keeps them matching
                                 ' the lookup above.
@@ -231,7 +231,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.T.ToString(), Remarks, Explain, "", "")
                             End If
@@ -246,7 +246,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_EN = Remarks
                                 list(0).E_EN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 ' New counter rows are stored as "CT", which keeps them matching
                                 ' the lookup above.
@@ -256,7 +256,7 @@ Partial Public Class IoBase_db
                             If (list.Count > 0) Then
                                 list(0).R_CN = Remarks
                                 list(0).E_CN = Explain
-                                _repository.UpdateAsync(list(0))
+                                _repository.UpdateAsync(list(0)).Wait()
                             Else
                                 Add(Addr, Bit_Type.CT.ToString(), Remarks, Explain, "", "")
                             End If
