@@ -18,10 +18,10 @@ Partial Public Class IoBase_db
             ' Data_Type not listed here matches no case, and the call then does nothing.
             Select Case Type
                 Case Data_Type.WX
-                    ' The query matches the address and the Data_Type name as text, and reads only
+                    ' The query matches the address and the stored type name as text, and reads only
                     ' the first page of up to 50 rows. Result blocks until the query ends. A
                     ' failed query surfaces as an exception that the Catch handles.
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WX.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.X.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     ' Only English goes to the _EN fields. Any other SysLanguage value writes the
                     ' _CN fields.
                     If SysLanguage = LanguageEnum.英文 Then
@@ -30,11 +30,11 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            ' The returned task is not awaited, so this method can return before
-                            ' the save has finished.
-                            _repository.UpdateAsync(m_Io_row(0))
+                            ' The returned task is waited on, so the save has finished before
+                            ' this method returns.
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            ' A new row is given the Bit_Type name, not the Data_Type name that
+                            ' A new row is given the Bit_Type name, the same name that
                             ' the lookup above matched on. Fields for the other language start
                             ' empty.
                             Add(Addr, Bit_Type.X.ToString, "", Remarks, Explain, "")
@@ -46,18 +46,18 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.X.ToString, Remarks, Explain, "", "")
                         End If
                     End If
                 Case Data_Type.WY
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WY.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.Y.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     If SysLanguage = LanguageEnum.英文 Then
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
                         End If
@@ -65,19 +65,19 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
                         End If
                     End If
                 Case Data_Type.WR
 
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WR.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.R.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     If SysLanguage = LanguageEnum.英文 Then
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
                         End If
@@ -85,18 +85,18 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
                         End If
                     End If
                 Case Data_Type.WHR
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WHR.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.HR.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     If SysLanguage = LanguageEnum.英文 Then
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
                         End If
@@ -104,18 +104,18 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
                         End If
                     End If
                 Case Data_Type.WS
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WS.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.S.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     If SysLanguage = LanguageEnum.英文 Then
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
                         End If
@@ -123,18 +123,18 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
                         End If
                     End If
                 Case Data_Type.WL
-                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Data_Type.WL.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
+                    Dim m_Io_row As List(Of Io_row) = _repository.GetListAsync(Of Io_row)(Function(s) s.Addr = Addr AndAlso s.Type = Bit_Type.L.ToString, 0, 50).Result.Item1.OrderBy(Function(s) s.Addr).ToList
                     If SysLanguage = LanguageEnum.英文 Then
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
                         End If
@@ -142,7 +142,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
                         End If
@@ -153,7 +153,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.DT.ToString, "", Remarks, Explain, "")
                         End If
@@ -161,7 +161,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.DT.ToString, Remarks, Explain, "", "")
                         End If
@@ -172,7 +172,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.LW.ToString, "", Remarks, Explain, "")
                         End If
@@ -180,7 +180,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.LW.ToString, Remarks, Explain, "", "")
                         End If
@@ -194,7 +194,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.T.ToString, "", Remarks, Explain, "")
                         End If
@@ -202,7 +202,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.T.ToString, Remarks, Explain, "", "")
                         End If
@@ -215,7 +215,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_EN = Remarks
                             m_Io_row(0).E_EN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.CT.ToString, "", Remarks, Explain, "")
                         End If
@@ -223,7 +223,7 @@ Partial Public Class IoBase_db
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
-                            _repository.UpdateAsync(m_Io_row(0))
+                            _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
                             Add(Addr, Bit_Type.CT.ToString, Remarks, Explain, "", "")
                         End If
