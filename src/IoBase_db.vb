@@ -9,8 +9,8 @@ Partial Public Class IoBase_db
     ''' </summary>
     Public Sub Add(ByVal Addr As Double, ByVal Type As String, Optional ByVal R_CN As String = "", Optional ByVal R_EN As String = "", Optional ByVal E_CN As String = "", Optional ByVal E_EN As String = "")
         Dim x As New Io_row With {.Addr = Addr, .Type = Type, .R_CN = R_CN, .R_EN = R_EN, .E_CN = E_CN, .E_EN = E_EN}
-        ' The insert is not awaited, so Add can return before the row is saved.
-        Me._repository.InsertAsync(x)
+        ' The insert is waited on, so Add returns only after the row is saved and reports any failure.
+        Me._repository.InsertAsync(x).GetAwaiter().GetResult()
     End Sub
 End Class
 End Namespace
