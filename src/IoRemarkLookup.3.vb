@@ -36,7 +36,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 ' Only the first row is written back. Its text is overwritten even
                                 ' when Remarks or Explain is empty.
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 ' When no row exists, the English text goes into the fourth and
                                 ' fifth Add arguments, and the third and sixth get empty strings.
@@ -48,7 +48,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 ' For Chinese, or any other non-English setting, the text goes
                                 ' into the third and fourth Add arguments, and the fifth and sixth
@@ -67,7 +67,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
                             End If
@@ -75,7 +75,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
                             End If
@@ -90,7 +90,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
                             End If
@@ -98,7 +98,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
                             End If
@@ -113,7 +113,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
                             End If
@@ -121,7 +121,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
                             End If
@@ -136,7 +136,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
                             End If
@@ -144,7 +144,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
                             End If
@@ -159,7 +159,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
                             End If
@@ -167,7 +167,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
                             End If
@@ -182,7 +182,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString, "", Remarks, Explain, "")
                             End If
@@ -190,7 +190,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString, Remarks, Explain, "", "")
                             End If
@@ -205,7 +205,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString, "", Remarks, Explain, "")
                             End If
@@ -213,7 +213,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString, Remarks, Explain, "", "")
                             End If
@@ -231,7 +231,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.T.ToString, "", Remarks, Explain, "")
                             End If
@@ -239,7 +239,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.T.ToString, Remarks, Explain, "", "")
                             End If
@@ -256,7 +256,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_EN = Remarks
                                 rows(0).E_EN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.CT.ToString, "", Remarks, Explain, "")
                             End If
@@ -264,7 +264,7 @@ Partial Public Class IoRemarkLookup
                             If rows.Count > 0 Then
                                 rows(0).R_CN = Remarks
                                 rows(0).E_CN = Explain
-                                _repository.UpdateAsync(rows.Item(0), Nothing)
+                                _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.CT.ToString, Remarks, Explain, "", "")
                             End If
