@@ -20,8 +20,8 @@ Partial Public Class IoRemarkLookup
             .E_CN = E_CN,
             .E_EN = E_EN
         }
-        ' Not awaited, so Add returns before the row is stored; an immediate read may miss it.
-        _repository.InsertAsync(row, Nothing)
+        ' Waits for the insert, so the row is stored (or the error is raised) before Add returns.
+        _repository.InsertAsync(row, Nothing).Wait()
     End Sub
 End Class
 End Namespace
