@@ -30,7 +30,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.X.ToString, "", Remarks, "", Explain)
                             End If
@@ -42,7 +42,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                             End If
@@ -55,7 +55,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                             End If
@@ -65,7 +65,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                             End If
@@ -77,7 +77,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                             End If
@@ -87,7 +87,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                             End If
@@ -99,7 +99,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                             End If
@@ -109,7 +109,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                             End If
@@ -121,7 +121,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                             End If
@@ -131,7 +131,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                             End If
@@ -143,7 +143,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                             End If
@@ -153,7 +153,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                             End If
@@ -169,7 +169,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.DT.ToString, "", Remarks, "", Explain)
                             End If
@@ -179,7 +179,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.DT.ToString, Remarks, "", Explain, "")
                             End If
@@ -193,7 +193,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.LW.ToString, "", Remarks, "", Explain)
                             End If
@@ -203,7 +203,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.LW.ToString, Remarks, "", Explain, "")
                             End If
@@ -218,7 +218,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.T.ToString, "", Remarks, "", Explain)
                             End If
@@ -228,7 +228,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.T.ToString, Remarks, "", Explain, "")
                             End If
@@ -242,7 +242,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_EN = Remarks
                                 Result.Item(0).E_EN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.CT.ToString, "", Remarks, "", Explain)
                             End If
@@ -252,7 +252,7 @@ Partial Public Class PLCNumInput1
                             If Result.Count > 0 Then
                                 Result.Item(0).R_CN = Remarks
                                 Result.Item(0).E_CN = Explain
-                                io_db._repository.UpdateAsync(Result.Item(0))
+                                io_db._repository.UpdateAsync(Result.Item(0)).Wait()
                             Else
                                 io_db.Add(Int(Addr), Bit_Type.CT.ToString, Remarks, "", Explain, "")
                             End If
