@@ -25,7 +25,7 @@ Partial Public Class StandbyLog_db
                         Dim FR As New StandbyLog_row
                         FR.Date = DateTime.Now.Date
                         FR.Data = ""
-                        db._repo.InsertAsync(Of StandbyLog_row)(FR, Nothing)
+                        db._repo.InsertAsync(Of StandbyLog_row)(FR, Nothing).Wait()
                         ' The row is read back after the insert so that the update writes to the
                         ' stored row.
                         Lists = db._repo.GetListAsync(Of StandbyLog_row)(Function(s) s.Date.Date = Date.Now.Date, 0, 50, False, Nothing).Result.Item1
@@ -38,7 +38,7 @@ Partial Public Class StandbyLog_db
                         Dim FR As New StandbyLog_row
                         FR.Date = DateTime.Now.Date.AddDays(-1)
                         FR.Data = ""
-                        db._repo.InsertAsync(Of StandbyLog_row)(FR, Nothing)
+                        db._repo.InsertAsync(Of StandbyLog_row)(FR, Nothing).Wait()
                         Lists = db._repo.GetListAsync(Of StandbyLog_row)(Function(s) s.Date.Date = Date.Now.Date.AddDays(-1).Date, 0, 50, False, Nothing).Result.Item1
                         Lists = Lists.OrderBy(Function(s) s.Date).ToList
                     End If
@@ -80,7 +80,7 @@ Partial Public Class StandbyLog_db
                     Str = Str & "," & CStr(VV2(i))
                 Next
                 Lists(0).Data = Str
-                db._repo.UpdateAsync(Of StandbyLog_row)(Lists(0), Nothing)
+                db._repo.UpdateAsync(Of StandbyLog_row)(Lists(0), Nothing).Wait()
                 PLC.AppState.StandbyLogUpdata = True
             Catch ex As Exception
 
