@@ -21,7 +21,7 @@ Public Class Base_db(Of T As Kintai.Entities.Entity)
 
     ''' <summary>Stores a new row.</summary>
     Public Sub Add(Row As T)
-        _repository.InsertAsync(Row, Nothing)
+        _repository.InsertAsync(Row, Nothing).Wait()
     End Sub
 End Class
 End Namespace

@@ -31,7 +31,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 ' Remarks and Explain go into the R_EN and E_EN positions of
                                 ' Add's parameter list; the other positions get empty strings.
@@ -43,7 +43,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                             End If
@@ -55,7 +55,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                             End If
@@ -63,7 +63,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                             End If
@@ -75,7 +75,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                             End If
@@ -83,7 +83,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                             End If
@@ -95,7 +95,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                             End If
@@ -103,7 +103,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                             End If
@@ -115,7 +115,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                             End If
@@ -123,7 +123,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                             End If
@@ -135,7 +135,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                             End If
@@ -143,7 +143,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                             End If
@@ -155,7 +155,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString, "", Remarks, "", Explain)
                             End If
@@ -163,7 +163,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.DT.ToString, Remarks, "", Explain, "")
                             End If
@@ -175,7 +175,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString, "", Remarks, "", Explain)
                             End If
@@ -183,7 +183,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.LW.ToString, Remarks, "", Explain, "")
                             End If
@@ -198,7 +198,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 ' The new row is stored as T, not as the Type passed in, so the
                                 ' lookup above finds it on the next save whichever of T, TS or TE
@@ -209,7 +209,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.T.ToString, Remarks, "", Explain, "")
                             End If
@@ -223,7 +223,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_EN = Remarks
                                 add8(0).E_EN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.CT.ToString, "", Remarks, "", Explain)
                             End If
@@ -231,7 +231,7 @@ Partial Public Class IoRemarkLookup
                             If add8.Count > 0 Then
                                 add8(0).R_CN = Remarks
                                 add8(0).E_CN = Explain
-                                _repository.UpdateAsync(add8(0), Nothing)
+                                _repository.UpdateAsync(add8(0), Nothing).Wait()
                             Else
                                 Add(Addr, Bit_Type.CT.ToString, Remarks, "", Explain, "")
                             End If
