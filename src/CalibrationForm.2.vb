@@ -9,7 +9,7 @@ Partial Public Class CalibrationForm
 
 #Region "参数"
     Private ObjectId As Integer
-    Private cam As CoreMotion
+    Private CaliMotion As CoreMotion
     Private MEC As EventControl
     Private AxisX, AxisY, AxisZ, AxisC, AxisA As Wmx_Axis
     Private AltimeterInput As Wmx_X
@@ -40,14 +40,10 @@ Partial Public Class CalibrationForm
         CamID = CamNum
         ' The image control names its camera by the number from 1, as the program editor does.
         C_NdividualImage1.TextStr = (CamNum + 1).ToString()
-        ' The calibration jobs (.3.vb) read the same values under their own names.
-        wOtJvy2MWH = ID : kZBJ7wFCcp = CamNum : qxcJU6XlcE = AltimeterInput
-        pwqJJpTyVR = AxisX : frqJselehj = AxisY : ftXJQXKXSC = AxisZ : u41JYYxejN = AxisC : qPBJruuSmt = AxisA
         ' Each form instance creates its own CoreMotion and EventControl on the shared Wmx3Lib.
         ' They are released when the form closes.
-        cam = New CoreMotion(Wmx_ControlerBase.Wmx3Lib)
+        CaliMotion = New CoreMotion(Wmx_ControlerBase.Wmx3Lib)
         MEC = New EventControl(Wmx_ControlerBase.Wmx3Lib)
-        TsQJuOsJRg = cam : T2EJbxyMsN = MEC
         ' Read and write addresses are both set to the axis number, so each field shows and drives
         ' the same axis it was built for.
         X_F.RAddr = AxisX.Num
@@ -68,7 +64,7 @@ Partial Public Class CalibrationForm
 
     End Sub
     Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        cam?.Dispose()
+        CaliMotion?.Dispose()
         MEC?.Dispose()
     End Sub
 #End Region

@@ -14,17 +14,6 @@ Namespace PLCAP
 Partial Public Class CalibrationForm
     Inherits PLCForm
 
-    Private wOtJvy2MWH As Integer
-
-    Private TsQJuOsJRg As CoreMotion
-
-    Private pwqJJpTyVR As Wmx_Axis 'CaliX
-    Private frqJselehj As Wmx_Axis 'CaliY
-    Private ftXJQXKXSC As Wmx_Axis 'CaliZ
-    Private u41JYYxejN As Wmx_Axis 'CaliC
-    Private qPBJruuSmt As Wmx_Axis 'CaliA
-    Private T2EJbxyMsN As EventControl, qxcJU6XlcE As Wmx_X, kZBJ7wFCcp As Integer
-
     Private cNtJ1kLH8J As Task(Of Boolean)
     Private TcFJEJxrSj As Task(Of Boolean)
 
@@ -41,7 +30,7 @@ Partial Public Class CalibrationForm
         job.PointY = New Double(11) {}
 
         ' ResultText starts as this path string, and Run appends the formatted results to it.
-        job.ResultText = "C:\Temp\cal_" & wOtJvy2MWH & ".bmp"
+        job.ResultText = "C:\Temp\cal_" & ObjectId & ".bmp"
 
 
         ' Robot calibration needs a finished camera calibration in this form instance. CyIJTJDKJK
@@ -156,7 +145,7 @@ Partial Public Class CalibrationForm
                 param.Profile.Velocity = Vel
                 param.Target = TargetPos
 
-                rslt = TsQJuOsJRg.Motion.StartPos(param)
+                rslt = CaliMotion.Motion.StartPos(param)
                 Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.CoreMotion, "", rslt, False, "", "")
             Case Module1.Posi_Mode.相对
                 Dim param As New WMX3ApiCLR.Motion.PosCommand
@@ -169,7 +158,7 @@ Partial Public Class CalibrationForm
                 param.Profile.Velocity = Vel
                 param.Target = TargetPos
 
-                rslt = TsQJuOsJRg.Motion.StartMov(param)
+                rslt = CaliMotion.Motion.StartMov(param)
                 Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.CoreMotion, "", rslt, False, "", "")
         End Select
 
@@ -255,7 +244,7 @@ Partial Public Class CalibrationForm
         param.Target(4) = TargetPos5
 
         ' Targets are absolute positions, and all five axes start and arrive together.
-        rslt = TsQJuOsJRg.Motion.StartLinearIntplPos(param)
+        rslt = CaliMotion.Motion.StartLinearIntplPos(param)
         Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.CoreMotion, "", rslt, False, "", "")
 
         Return True
@@ -311,9 +300,9 @@ Partial Public Class CalibrationForm
 
     Private Function AxesReady() As Boolean
         ' All five axes must be servo on, homed and free of errors.
-        Dim servoOn As Boolean = pwqJJpTyVR.Servo_On AndAlso frqJselehj.Servo_On AndAlso ftXJQXKXSC.Servo_On AndAlso u41JYYxejN.Servo_On AndAlso qPBJruuSmt.Servo_On
-        Dim homeOk As Boolean = pwqJJpTyVR.Home_OK AndAlso frqJselehj.Home_OK AndAlso ftXJQXKXSC.Home_OK AndAlso u41JYYxejN.Home_OK AndAlso qPBJruuSmt.Home_OK
-        Dim noError As Boolean = Not pwqJJpTyVR.Err或硬限位触发 AndAlso Not frqJselehj.Err或硬限位触发 AndAlso Not ftXJQXKXSC.Err或硬限位触发 AndAlso Not u41JYYxejN.Err或硬限位触发 AndAlso Not qPBJruuSmt.Err或硬限位触发
+        Dim servoOn As Boolean = AxisX.Servo_On AndAlso AxisY.Servo_On AndAlso AxisZ.Servo_On AndAlso AxisC.Servo_On AndAlso AxisA.Servo_On
+        Dim homeOk As Boolean = AxisX.Home_OK AndAlso AxisY.Home_OK AndAlso AxisZ.Home_OK AndAlso AxisC.Home_OK AndAlso AxisA.Home_OK
+        Dim noError As Boolean = Not AxisX.Err或硬限位触发 AndAlso Not AxisY.Err或硬限位触发 AndAlso Not AxisZ.Err或硬限位触发 AndAlso Not AxisC.Err或硬限位触发 AndAlso Not AxisA.Err或硬限位触发
         If servoOn Then
             If homeOk Then
                 Return noError
@@ -351,38 +340,38 @@ Partial Public Class CalibrationForm
 
             ' Trig_Pos is read again after any retract to 0, so the travel measured at the end
             ' counts from where the probe stroke starts.
-            Dim Trig_Pos As Double = CaliForm.ftXJQXKXSC.Position
+            Dim Trig_Pos As Double = CaliForm.AxisZ.Position
 
             If CaliForm.AxesReady() = False Then
                 Return False
             End If
 
-            Rslt = CaliForm.T2EJbxyMsN.ClearAllEvent()
+            Rslt = CaliForm.MEC.ClearAllEvent()
 
             Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.Event, "", Rslt, False, "", "")
 
             ' If the sensor input is already on, Z first moves to absolute 0 at velocity 1 and the
             ' code waits for the input to clear, so the stop event is armed only while the input
             ' is off.
-            If CaliForm.qxcJU6XlcE.Input Then
-                CaliForm.PMove(CaliForm.ftXJQXKXSC, 1, 0, CaliForm.ftXJQXKXSC.Acc)
-                While (CaliForm.qxcJU6XlcE.Input)
+            If CaliForm.AltimeterInput.Input Then
+                CaliForm.PMove(CaliForm.AxisZ, 1, 0, CaliForm.AxisZ.Acc)
+                While (CaliForm.AltimeterInput.Input)
                     Thread.Sleep(100)
                 End While
-                CaliForm.ftXJQXKXSC.Err或硬限位触发 = False
+                CaliForm.AxisZ.Err或硬限位触发 = False
                 Thread.Sleep(100)
             End If
 
             ' The event watches the sensor's own bit, at the address taken from
-            ' qxcJU6XlcE.Actual_Addr, with Invert set, and its output stops only the Z axis.
+            ' AltimeterInput.Actual_Addr, with Invert set, and its output stops only the Z axis.
             EventObj.InputFunction = CType(1, WMX3ApiCLR.EventControl.EventInputFunction)
             EventObj.Input_IOBit.IOSourceType = CType(0, WMX3ApiCLR.IOSourceType)
             EventObj.Input_IOBit.Invert = 1
-            EventObj.Input_IOBit.ByteAddress = CaliForm.qxcJU6XlcE.Actual_Addr.CH
-            EventObj.Input_IOBit.BitAddress = CaliForm.qxcJU6XlcE.Actual_Addr.No
+            EventObj.Input_IOBit.ByteAddress = CaliForm.AltimeterInput.Actual_Addr.CH
+            EventObj.Input_IOBit.BitAddress = CaliForm.AltimeterInput.Actual_Addr.No
 
             EventObj.OutputFunction = CType(4, WMX3ApiCLR.EventControl.EventOutputFunction)
-            EventObj.Output_StopSingleAxis.Axis = CaliForm.ftXJQXKXSC.Num
+            EventObj.Output_StopSingleAxis.Axis = CaliForm.AxisZ.Num
             ' SingleShot and DisableAfterActivate make the event fire once, so it cannot stop a
             ' later Z move. ClearAllEvent above removes any event left from an earlier probe.
             EventObj.Output_StopSingleAxis.SingleShot = 1
@@ -392,17 +381,17 @@ Partial Public Class CalibrationForm
 
             Dim EventOkNum As Integer = 0
 
-            Rslt = CaliForm.T2EJbxyMsN.SetEvent(EventOkNum, EventObj)
+            Rslt = CaliForm.MEC.SetEvent(EventOkNum, EventObj)
             '--------WMX3错误处理-------
             Wmx_ControlerBase.ErrProcess(Wmx_ControlerBase.ErrModule.Event, "", Rslt, False, "", "")
 
 
             ' This is a relative move of Distance at velocity 1. It starts only after SetEvent, so
             ' the stop is armed for the whole probe stroke.
-            Trig_Pos = CaliForm.ftXJQXKXSC.Position
-            CaliForm.PMove(CaliForm.ftXJQXKXSC, 1, Distance, CaliForm.ftXJQXKXSC.Acc, Module1.Posi_Mode.相对)
+            Trig_Pos = CaliForm.AxisZ.Position
+            CaliForm.PMove(CaliForm.AxisZ, 1, Distance, CaliForm.AxisZ.Acc, Module1.Posi_Mode.相对)
 
-            While (CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发)
+            While (CaliForm.AxisZ.INP = False OrElse CaliForm.AxisZ.Err或硬限位触发)
                 Thread.Sleep(100)
             End While
 
@@ -410,7 +399,7 @@ Partial Public Class CalibrationForm
             ' Measured travel is rounded to 6 decimals and compared with the commanded Distance.
             ' For example, Trig_Pos 10, Distance 5 and a stop at 13.2 give 3.2 < 5, so True means
             ' the sensor halted Z before the full move.
-            Dim moveDistance As Double = Math.Round(CaliForm.ftXJQXKXSC.Position - Trig_Pos, 6)
+            Dim moveDistance As Double = Math.Round(CaliForm.AxisZ.Position - Trig_Pos, 6)
 
             Return moveDistance < Distance
         End Function
@@ -508,11 +497,11 @@ Partial Public Class CalibrationForm
                 '无法回原点直接返回
                 Return False
             End If
-            FilePositionArray.X = CaliForm.pwqJJpTyVR.Position
-            FilePositionArray.Y = CaliForm.frqJselehj.Position
-            FilePositionArray.Z = CaliForm.ftXJQXKXSC.Position
-            FilePositionArray.C = CaliForm.u41JYYxejN.Position
-            FilePositionArray.A = CaliForm.qPBJruuSmt.Position
+            FilePositionArray.X = CaliForm.AxisX.Position
+            FilePositionArray.Y = CaliForm.AxisY.Position
+            FilePositionArray.Z = CaliForm.AxisZ.Position
+            FilePositionArray.C = CaliForm.AxisC.Position
+            FilePositionArray.A = CaliForm.AxisA.Position
             'Read Cali File
             If CaliFunction.ReadCameraData("D:\CalFile2.ini") = 0 Then
 
@@ -539,27 +528,27 @@ Partial Public Class CalibrationForm
                     ' This blocks until all five axes report INP with no error flag. There is no
                     ' timeout and the stop flag is not read here, so a lasting axis error keeps
                     ' the job in this loop.
-                    While CaliForm.pwqJJpTyVR.INP = False OrElse CaliForm.frqJselehj.INP = False OrElse CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.u41JYYxejN.INP = False OrElse CaliForm.qPBJruuSmt.INP = False OrElse
-                                      CaliForm.pwqJJpTyVR.Err或硬限位触发 OrElse CaliForm.frqJselehj.Err或硬限位触发 OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发 OrElse
-                                      CaliForm.u41JYYxejN.Err或硬限位触发 OrElse CaliForm.qPBJruuSmt.Err或硬限位触发
+                    While CaliForm.AxisX.INP = False OrElse CaliForm.AxisY.INP = False OrElse CaliForm.AxisZ.INP = False OrElse CaliForm.AxisC.INP = False OrElse CaliForm.AxisA.INP = False OrElse
+                                      CaliForm.AxisX.Err或硬限位触发 OrElse CaliForm.AxisY.Err或硬限位触发 OrElse CaliForm.AxisZ.Err或硬限位触发 OrElse
+                                      CaliForm.AxisC.Err或硬限位触发 OrElse CaliForm.AxisA.Err或硬限位触发
 
                         Thread.Sleep(1)
                     End While
 
-                    If Not CaliForm.Line5(CaliForm.pwqJJpTyVR,
-                                     CaliForm.frqJselehj,
-                                     CaliForm.ftXJQXKXSC,
-                                     CaliForm.u41JYYxejN,
-                                     CaliForm.qPBJruuSmt,
+                    If Not CaliForm.Line5(CaliForm.AxisX,
+                                     CaliForm.AxisY,
+                                     CaliForm.AxisZ,
+                                     CaliForm.AxisC,
+                                     CaliForm.AxisA,
                                      view.Positions(view.Index).X, view.Positions(view.Index).Y, view.Positions(view.Index).Z, view.Positions(view.Index).C, view.Positions(view.Index).A,
                                      Convert.ToDouble(CaliForm.Vel.Value), Convert.ToDouble(CaliForm.Acc.Value)) Then
                         Return False
                     End If
 
 
-                    While CaliForm.pwqJJpTyVR.INP = False OrElse CaliForm.frqJselehj.INP = False OrElse CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.u41JYYxejN.INP = False OrElse CaliForm.qPBJruuSmt.INP = False OrElse
-                                      CaliForm.pwqJJpTyVR.Err或硬限位触发 OrElse CaliForm.frqJselehj.Err或硬限位触发 OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发 OrElse
-                                      CaliForm.u41JYYxejN.Err或硬限位触发 OrElse CaliForm.qPBJruuSmt.Err或硬限位触发
+                    While CaliForm.AxisX.INP = False OrElse CaliForm.AxisY.INP = False OrElse CaliForm.AxisZ.INP = False OrElse CaliForm.AxisC.INP = False OrElse CaliForm.AxisA.INP = False OrElse
+                                      CaliForm.AxisX.Err或硬限位触发 OrElse CaliForm.AxisY.Err或硬限位触发 OrElse CaliForm.AxisZ.Err或硬限位触发 OrElse
+                                      CaliForm.AxisC.Err或硬限位触发 OrElse CaliForm.AxisA.Err或硬限位触发
                         Thread.Sleep(1)
                     End While
                     '相机拍照
@@ -567,7 +556,7 @@ Partial Public Class CalibrationForm
                     ' Capture happens only after the in-position wait and the Delay pause in
                     ' milliseconds, so the image matches a settled pose.
                     Dim bmp As Bitmap = Nothing
-                    PLC.Cam.cloneobject.visionOperates(CaliForm.kZBJ7wFCcp).CaptureImage(bmp)
+                    PLC.Cam.cloneobject.visionOperates(CaliForm.CamID).CaptureImage(bmp)
 
                     '获取图像数据
                     Dim ImageBytes() As Byte = CaliForm.BitmapToBytes(bmp)
@@ -575,11 +564,11 @@ Partial Public Class CalibrationForm
                     ' The same PositionArray that held the start pose is overwritten with the
                     ' positions read after settling and capture. The library therefore gets
                     ' measured positions, not the commanded targets.
-                    FilePositionArray.X = CaliForm.pwqJJpTyVR.Position
-                    FilePositionArray.Y = CaliForm.frqJselehj.Position
-                    FilePositionArray.Z = CaliForm.ftXJQXKXSC.Position
-                    FilePositionArray.C = CaliForm.u41JYYxejN.Position
-                    FilePositionArray.A = CaliForm.qPBJruuSmt.Position
+                    FilePositionArray.X = CaliForm.AxisX.Position
+                    FilePositionArray.Y = CaliForm.AxisY.Position
+                    FilePositionArray.Z = CaliForm.AxisZ.Position
+                    FilePositionArray.C = CaliForm.AxisC.Position
+                    FilePositionArray.A = CaliForm.AxisA.Position
 
                     '机械标定数据采集
                     CaliFunction.GetRobotCaliDataDot(FilePositionArray, ImageBytes, bmp.Height, bmp.Width)
@@ -599,7 +588,7 @@ Partial Public Class CalibrationForm
 
 
                 ''标定过程
-                CaliFunction.RobotCaliFun(CaliForm.wOtJvy2MWH, "D:\CalFile2Param.ini", PointX, PointY)
+                CaliFunction.RobotCaliFun(CaliForm.ObjectId, "D:\CalFile2Param.ini", PointX, PointY)
                 ''输出UVW及计算精度值
                 For view.Index = 0 To 11
                     ' PointX and PointY are read for indices 0 to 11 after RobotCaliFun, so both
@@ -662,24 +651,24 @@ Partial Public Class CalibrationForm
                 CaliForm.Invoke(HighlightInvoker)
 
 
-                While CaliForm.pwqJJpTyVR.INP = False OrElse CaliForm.frqJselehj.INP = False OrElse CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.u41JYYxejN.INP = False OrElse CaliForm.qPBJruuSmt.INP = False OrElse
-                                 CaliForm.pwqJJpTyVR.Err或硬限位触发 OrElse CaliForm.frqJselehj.Err或硬限位触发 OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发 OrElse
-                                CaliForm.u41JYYxejN.Err或硬限位触发 OrElse CaliForm.qPBJruuSmt.Err或硬限位触发
+                While CaliForm.AxisX.INP = False OrElse CaliForm.AxisY.INP = False OrElse CaliForm.AxisZ.INP = False OrElse CaliForm.AxisC.INP = False OrElse CaliForm.AxisA.INP = False OrElse
+                                 CaliForm.AxisX.Err或硬限位触发 OrElse CaliForm.AxisY.Err或硬限位触发 OrElse CaliForm.AxisZ.Err或硬限位触发 OrElse
+                                CaliForm.AxisC.Err或硬限位触发 OrElse CaliForm.AxisA.Err或硬限位触发
                     Thread.Sleep(1)
                 End While
 
-                If Not CaliForm.Line5(CaliForm.pwqJJpTyVR,
-                            CaliForm.frqJselehj,
-                            CaliForm.ftXJQXKXSC,
-                            CaliForm.u41JYYxejN,
-                            CaliForm.qPBJruuSmt,
+                If Not CaliForm.Line5(CaliForm.AxisX,
+                            CaliForm.AxisY,
+                            CaliForm.AxisZ,
+                            CaliForm.AxisC,
+                            CaliForm.AxisA,
                             caM.pd(Index).X, caM.pd(Index).Y, caM.pd(Index).Z, caM.pd(Index).C, caM.pd(Index).A,
                             Convert.ToDouble(CaliForm.Vel.Value), Convert.ToDouble(CaliForm.Acc.Value)) Then
                     Return False
                 End If
-                While CaliForm.pwqJJpTyVR.INP = False OrElse CaliForm.frqJselehj.INP = False OrElse CaliForm.ftXJQXKXSC.INP = False OrElse CaliForm.u41JYYxejN.INP = False OrElse CaliForm.qPBJruuSmt.INP = False OrElse
-                              CaliForm.pwqJJpTyVR.Err或硬限位触发 OrElse CaliForm.frqJselehj.Err或硬限位触发 OrElse CaliForm.ftXJQXKXSC.Err或硬限位触发 OrElse
-                             CaliForm.u41JYYxejN.Err或硬限位触发 OrElse CaliForm.qPBJruuSmt.Err或硬限位触发
+                While CaliForm.AxisX.INP = False OrElse CaliForm.AxisY.INP = False OrElse CaliForm.AxisZ.INP = False OrElse CaliForm.AxisC.INP = False OrElse CaliForm.AxisA.INP = False OrElse
+                              CaliForm.AxisX.Err或硬限位触发 OrElse CaliForm.AxisY.Err或硬限位触发 OrElse CaliForm.AxisZ.Err或硬限位触发 OrElse
+                             CaliForm.AxisC.Err或硬限位触发 OrElse CaliForm.AxisA.Err或硬限位触发
                     Thread.Sleep(1)
                 End While
 
@@ -687,16 +676,16 @@ Partial Public Class CalibrationForm
                 ' The Delay value is in milliseconds and is applied after INP, before the capture.
                 Thread.Sleep(Convert.ToInt32(CaliForm.Delay.Value))
                 Dim bmp As Bitmap = Nothing
-                PLC.Cam.cloneobject.visionOperates(CaliForm.kZBJ7wFCcp).CaptureImage(bmp)
+                PLC.Cam.cloneobject.visionOperates(CaliForm.CamID).CaptureImage(bmp)
 
                 '获取图像数据
                 Dim ImageBytes() As Byte = CaliForm.BitmapToBytes(bmp)
 
-                FilePositionArray.X = CaliForm.pwqJJpTyVR.Position
-                FilePositionArray.Y = CaliForm.frqJselehj.Position
-                FilePositionArray.Z = CaliForm.ftXJQXKXSC.Position
-                FilePositionArray.C = CaliForm.u41JYYxejN.Position
-                FilePositionArray.A = CaliForm.qPBJruuSmt.Position
+                FilePositionArray.X = CaliForm.AxisX.Position
+                FilePositionArray.Y = CaliForm.AxisY.Position
+                FilePositionArray.Z = CaliForm.AxisZ.Position
+                FilePositionArray.C = CaliForm.AxisC.Position
+                FilePositionArray.A = CaliForm.AxisA.Position
 
 
                 '相机标定数据采集
