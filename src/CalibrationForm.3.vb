@@ -14,11 +14,11 @@ Namespace PLCAP
 Partial Public Class CalibrationForm
     Inherits PLCForm
 
-    Private cNtJ1kLH8J As Task(Of Boolean)
-    Private TcFJEJxrSj As Task(Of Boolean)
+    Private CameraCaliTask As Task(Of Boolean)
+    Private RobotCaliTask As Task(Of Boolean)
 
-    Private CyIJTJDKJK As Boolean
-    Private daxJAieWau As Boolean
+    Private CameraCalibrated As Boolean
+    Private StopRequested As Boolean
 
 
     Private Async Sub CollectionData_Click(sender As Object, e As EventArgs) Handles CollectionData.Click
@@ -33,9 +33,9 @@ Partial Public Class CalibrationForm
         job.ResultText = "C:\Temp\cal_" & ObjectId & ".bmp"
 
 
-        ' Robot calibration needs a finished camera calibration in this form instance. CyIJTJDKJK
-        ' is set only at the end of a successful CameraCaliJob.Run.
-        If CyIJTJDKJK = False Then
+        ' Robot calibration needs a finished camera calibration in this form instance.
+        ' CameraCalibrated is set only at the end of a successful CameraCaliJob.Run.
+        If CameraCalibrated = False Then
             MsgBox("标定完成后才可以获取标定数据")
             Return
         End If
@@ -43,11 +43,11 @@ Partial Public Class CalibrationForm
         SetControlsEnabled(False)
 
         TabControl2.SelectedIndex = 2
-        TcFJEJxrSj = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
+        RobotCaliTask = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
         ' After Await, the code resumes on the UI thread, so the tree colors and controls can be
         ' changed directly.
         Try
-            Await TcFJEJxrSj
+            Await RobotCaliTask
         Catch
         End Try
         ''FOR回原点复位树目录颜色
@@ -58,7 +58,7 @@ Partial Public Class CalibrationForm
         Next
         SetControlsEnabled(True)
 
-        If Not TcFJEJxrSj.IsFaulted AndAlso TcFJEJxrSj.Result = True Then
+        If Not RobotCaliTask.IsFaulted AndAlso RobotCaliTask.Result = True Then
             MsgBox("标定完成")
         Else
             MsgBox("标定失败,请确认标定点的选取及数据的移动状态是否正常.")
@@ -77,9 +77,9 @@ Partial Public Class CalibrationForm
         SetControlsEnabled(False)
 
         TabControl2.SelectedIndex = 0
-        cNtJ1kLH8J = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
+        CameraCaliTask = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
         Try
-            Await cNtJ1kLH8J
+            Await CameraCaliTask
         Catch
         End Try
 
@@ -90,7 +90,7 @@ Partial Public Class CalibrationForm
         Next
         SetControlsEnabled(True)
 
-        If Not cNtJ1kLH8J.IsFaulted AndAlso cNtJ1kLH8J.Result = True Then
+        If Not CameraCaliTask.IsFaulted AndAlso CameraCaliTask.Result = True Then
             MsgBox("")
         Else
             MsgBox("")
@@ -101,7 +101,7 @@ Partial Public Class CalibrationForm
         ' The flag is read only at the start of each point. The current move and capture finish
         ' first, and each job resets the flag when it starts, so a press before a run is
         ' discarded.
-        daxJAieWau = True
+        StopRequested = True
     End Sub
 
 
@@ -513,10 +513,10 @@ Partial Public Class CalibrationForm
                 CaliForm.Invoke(New MethodInvoker(AddressOf view.FillTree))
 
 
-                CaliForm.daxJAieWau = False
+                CaliForm.StopRequested = False
                 For view.Index = 0 To view.Positions.Count - 1
 
-                    If CaliForm.daxJAieWau = True Then
+                    If CaliForm.StopRequested = True Then
                         Return False
                     End If
                     '更新任务栏
@@ -620,10 +620,10 @@ Partial Public Class CalibrationForm
         End Sub
 
         Public Function Run() As Boolean
-            Dim caM As af = Nothing
-            caM = New af(caM)
-            caM.pe = Me
-            caM.pd = New List(Of PositionArray)
+            Dim view As CameraCaliView = Nothing
+            view = New CameraCaliView(view)
+            view.Job = Me
+            view.Positions = New List(Of PositionArray)
 
             Dim FilePositionArray As New PositionArray
 
@@ -631,22 +631,22 @@ Partial Public Class CalibrationForm
                 Return False
             End If
 
-            ' CyIJTJDKJK is cleared before any motion and set again only after every point is
-            ' captured. A stop or a failed Line5 leaves it False, which blocks CollectionData.
-            CaliForm.CyIJTJDKJK = False
-            CaliForm.daxJAieWau = False
+            ' CameraCalibrated is cleared before any motion and set again only after every point
+            ' is captured. A stop or a failed Line5 leaves it False, which blocks CollectionData.
+            CaliForm.CameraCalibrated = False
+            CaliForm.StopRequested = False
             ''更新任务栏
-            CaliForm.Invoke(New MethodInvoker(AddressOf caM.pg))
-            ' Invoke is synchronous, so caM.pg has finished on the UI thread before caM.pd.Count
-            ' is read. VB evaluates the For bound once, so items added to pd later are not
-            ' visited.
-            For Index = 0 To caM.pd.Count - 1
-                If CaliForm.daxJAieWau = True Then
+            CaliForm.Invoke(New MethodInvoker(AddressOf view.ReadPoints))
+            ' Invoke is synchronous, so view.ReadPoints has finished on the UI thread before
+            ' view.Positions.Count is read. VB evaluates the For bound once, so items added to
+            ' Positions later are not visited.
+            For Index = 0 To view.Positions.Count - 1
+                If CaliForm.StopRequested = True Then
                     Return False
                 End If
                 ''更新任务栏
                 If HighlightInvoker Is Nothing Then
-                    HighlightInvoker = New MethodInvoker(AddressOf pc)
+                    HighlightInvoker = New MethodInvoker(AddressOf HighlightCurrent)
                 End If
                 CaliForm.Invoke(HighlightInvoker)
 
@@ -662,7 +662,7 @@ Partial Public Class CalibrationForm
                             CaliForm.AxisZ,
                             CaliForm.AxisC,
                             CaliForm.AxisA,
-                            caM.pd(Index).X, caM.pd(Index).Y, caM.pd(Index).Z, caM.pd(Index).C, caM.pd(Index).A,
+                            view.Positions(Index).X, view.Positions(Index).Y, view.Positions(Index).Z, view.Positions(Index).C, view.Positions(Index).A,
                             Convert.ToDouble(CaliForm.Vel.Value), Convert.ToDouble(CaliForm.Acc.Value)) Then
                     Return False
                 End If
@@ -693,14 +693,14 @@ Partial Public Class CalibrationForm
                 bmp.Dispose()
 
                 ''更新任务栏
-                CaliForm.Invoke(New MethodInvoker(AddressOf caM.ph))
+                CaliForm.Invoke(New MethodInvoker(AddressOf view.ShowProgress))
             Next
 
 
             ''更新任务栏
             CaliForm.Invoke(New MethodInvoker(AddressOf CaliForm.ShowCameraCaliDone))
 
-            CaliForm.CyIJTJDKJK = True
+            CaliForm.CameraCalibrated = True
             Return True
         End Function
     End Class

@@ -5,7 +5,8 @@ Namespace PLCAP
 ''' <summary>
 ''' The members of CalibrationForm that its other parts call and that no file declares: the height
 ''' probe task, the guards and folders of the screen, the image bytes of a capture, and the camera
-''' calibration's point list (af) and current-point highlight (CameraCaliJob.pc).
+''' calibration's point list (CameraCaliView) and current-point highlight
+''' (CameraCaliJob.HighlightCurrent).
 ''' </summary>
 Partial Public Class CalibrationForm
 
@@ -51,36 +52,36 @@ Partial Public Class CalibrationForm
         End Try
     End Function
 
-    ''' <summary>The camera calibration's points: pg (on the UI thread) reads them from TreeView1,
-    ''' ph shows the progress.</summary>
-    Friend NotInheritable Class af
-        Public pe As CameraCaliJob
-        Public pd As List(Of PositionArray)
+    ''' <summary>The camera calibration's points: ReadPoints (on the UI thread) reads them from
+    ''' TreeView1, ShowProgress shows the progress.</summary>
+    Friend NotInheritable Class CameraCaliView
+        Public Job As CameraCaliJob
+        Public Positions As List(Of PositionArray)
 
-        Public Sub New(other As af)
+        Public Sub New(other As CameraCaliView)
             If other IsNot Nothing Then
-                pe = other.pe
-                pd = other.pd
+                Job = other.Job
+                Positions = other.Positions
             End If
         End Sub
 
-        Public Sub pg()
-            For Each node As TreeNode In pe.CaliForm.TreeView1.Nodes(0).Nodes
+        Public Sub ReadPoints()
+            For Each node As TreeNode In Job.CaliForm.TreeView1.Nodes(0).Nodes
                 Dim ArrayIns = node.Text.Split()
-                pd.Add(New PositionArray With {.X = CType(ArrayIns(0).Remove(0, 2), Double), .Y = CType(ArrayIns(1).Remove(0, 2), Double),
+                Positions.Add(New PositionArray With {.X = CType(ArrayIns(0).Remove(0, 2), Double), .Y = CType(ArrayIns(1).Remove(0, 2), Double),
                        .Z = CType(ArrayIns(2).Remove(0, 2), Double), .C = CType(ArrayIns(3).Remove(0, 2), Double), .A = CType(ArrayIns(4).Remove(0, 2), Double)})
             Next
-            pe.CaliForm.Photo_Process.Text = "0/" & pd.Count
+            Job.CaliForm.Photo_Process.Text = "0/" & Positions.Count
         End Sub
 
-        Public Sub ph()
-            pe.CaliForm.Photo_Process.Text = pe.Index + 1 & "/" & pd.Count
+        Public Sub ShowProgress()
+            Job.CaliForm.Photo_Process.Text = Job.Index + 1 & "/" & Positions.Count
         End Sub
     End Class
 
     Partial Friend NotInheritable Class CameraCaliJob
         ''' <summary>Marks the current point (Index) green in TreeView1.</summary>
-        Public Sub pc()
+        Public Sub HighlightCurrent()
             For i As Integer = 0 To CaliForm.TreeView1.Nodes(0).Nodes.Count - 1
                 CaliForm.TreeView1.Nodes(0).Nodes(i).BackColor = If(i = Index, Color.Green, SystemColors.Control)
             Next
