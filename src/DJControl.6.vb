@@ -2,11 +2,11 @@ Namespace PLCAP
 Partial Class DJControl
     Inherits UserControl
 
-    Private mNLvPo61kM As Double ' 图片放大比例
+    Private PanelScale As Double ' 图片放大比例
 
-    Private U7rvMcKPp3 As String
+    Private PasteStr As String
 
-    Private AQrvL9W0hn As Boolean
+    Private LoadComp As Boolean
 
     ''' <summary>
     ''' Opens the edit dialog with no command, then inserts the result above the current row. If the
@@ -70,10 +70,10 @@ Partial Class DJControl
     ''' </summary>
     Private Sub Insert()
         BeginChange(Me.DotTableDataGridView)
-        If Me.U7rvMcKPp3 IsNot Nothing Then
+        If Me.PasteStr IsNot Nothing Then
             Dim newline As DJDataSet.DJRow = DJ_dbDataSet.DJ.NewRow
             newline.ID = DJBindingSource.Position
-            newline.Command = Me.U7rvMcKPp3
+            newline.Command = Me.PasteStr
             For i As Integer = Math.Max(DJBindingSource.Position, 0) To DJBindingSource.Count - 1
                 DJ_dbDataSet.DJ.Rows(i)("NO") = 10000 + i
             Next
@@ -91,7 +91,7 @@ Partial Class DJControl
         If Me.DotTableDataGridView.SelectedRows.Count > 0 Then
 
             ' Cells(1) is the command text. Only the first selected row is copied.
-            Me.U7rvMcKPp3 = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
+            Me.PasteStr = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
             ' Paste and insert-from-clipboard stay disabled from Load until a copy or delete fills
             ' the clipboard field.
             Me.粘贴ToolStripMenuItem1.Enabled = True
@@ -111,7 +111,7 @@ Partial Class DJControl
                 If MsgBox("", MsgBoxStyle.OkCancel, "IXTADOR Control_PLCAP") = MsgBoxResult.Ok Then
                     If Me.DotTableDataGridView.SelectedRows.Count > 0 Then
                         BeginChange(Me.DotTableDataGridView)
-                        Me.U7rvMcKPp3 = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
+                        Me.PasteStr = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
                         ' Removes the row at the binding position, which is not necessarily the
                         ' first selected row.
                         Me.DotTableDataGridView.Rows.RemoveAt(DJBindingSource.Position)
@@ -137,7 +137,7 @@ Partial Class DJControl
                 If MsgBox("", MsgBoxStyle.OkCancel, "IXTADOR 控制_PLCAP") = MsgBoxResult.Ok Then
                     If Me.DotTableDataGridView.SelectedRows.Count > 0 Then
                         BeginChange(Me.DotTableDataGridView)
-                        Me.U7rvMcKPp3 = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
+                        Me.PasteStr = Me.DotTableDataGridView.SelectedRows(0).Cells(1).Value
                         Me.DotTableDataGridView.Rows.RemoveAt(DJBindingSource.Position)
                         UpdateTable()
                         EndChange(Me.DotTableDataGridView)
@@ -163,15 +163,15 @@ Partial Class DJControl
     ''' row numbered 0 instead.
     ''' </summary>
     Private Sub EditPaste()
-        If Me.U7rvMcKPp3 IsNot Nothing Then
+        If Me.PasteStr IsNot Nothing Then
             If DJBindingSource.Count > 0 Then
                 BeginChange(Me.DotTableDataGridView)
-                DJ_dbDataSet.DJ.Rows(DJBindingSource.Position)("Command") = Me.U7rvMcKPp3
+                DJ_dbDataSet.DJ.Rows(DJBindingSource.Position)("Command") = Me.PasteStr
                 UpdateTable()
                 EndChange(Me.DotTableDataGridView)
             Else
                 BeginChange(Me.DotTableDataGridView)
-                DJ_dbDataSet.DJ.Rows.Add(DJBindingSource.Count, Me.U7rvMcKPp3)
+                DJ_dbDataSet.DJ.Rows.Add(DJBindingSource.Count, Me.PasteStr)
                 UpdateTable()
                 EndChange(Me.DotTableDataGridView)
             End If
@@ -358,7 +358,7 @@ Partial Class DJControl
     Private Sub DJControl_Disposed(sender As Object, e As EventArgs)
         Dis = Nothing
         ' Set True only as the last step of Load, before the timer starts.
-        AQrvL9W0hn = False
+        LoadComp = False
         ' Overlays are cleared before the image is disposed, and the viewer is disposed last. The
         ' null-conditional calls skip any part that is absent.
         ImageViewer1?.Image?.Overlays.Default.Clear()
@@ -369,7 +369,7 @@ Partial Class DJControl
     Private Sub DJControl_Load(sender As Object, e As EventArgs)
         ' Dis is dereferenced here, so Dis must be set before the control loads.
         PLC.SetManualNum(Me, Me.Dis.ProgramNum)
-        AQrvL9W0hn = False
+        LoadComp = False
         ImageViewer1.ZoomToFit = True
         ImageViewer1.ActiveTool = Vision.ImageViewer.ViewerTools.Pan
         Me.自适应.Checked = True
@@ -417,18 +417,18 @@ Partial Class DJControl
         ' give a scale of 2.5. If both are 0, the Double division gives Infinity and CInt below
         ' throws.
         If Me.Panle.Width > Me.Panle.Length Then
-            mNLvPo61kM = 1000 / Me.Panle.Width
+            PanelScale = 1000 / Me.Panle.Width
         Else
-            mNLvPo61kM = 1000 / Me.Panle.Length
+            PanelScale = 1000 / Me.Panle.Length
         End If
 
         ' Width uses Panle.Width, while height uses L, not Panle.Length. Example: with scale 2.5,
         ' Width 400 and L 300 give a 1000 × 750 image.
-        ImageViewer1.Image.SetSize(CInt(Panle.Width * mNLvPo61kM), CInt(Me.L * mNLvPo61kM))
+        ImageViewer1.Image.SetSize(CInt(Panle.Width * PanelScale), CInt(Me.L * PanelScale))
 
 
         SetPanleBySize(ImageViewer1)
-        AQrvL9W0hn = True
+        LoadComp = True
         Me.DotTableDataGridView.Visible = True
         Me.DotTableDataGridView.Focus()
         Timer1.Start()

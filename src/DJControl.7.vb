@@ -9,18 +9,18 @@ Namespace PLCAP
 Partial Public Class DJControl
     Inherits System.Windows.Forms.UserControl
 
-    Private KI6vCW0W0V As Boolean
+    Private PointsChanged As Boolean
 #Region "示教添加"
 
     ''' <summary>
-    ''' Ignored while AQrvL9W0hn is False. Only PointChanged sets KI6vCW0W0V, and nothing here
+    ''' Ignored while LoadComp is False. Only PointChanged sets PointsChanged, and nothing here
     ''' clears it again.
     ''' </summary>
     Private Sub OnContoursChanged(e As Vision.ImageViewer, g As Vision.Contour.ContoursChangedAction)
-        If AQrvL9W0hn = False Then Exit Sub
+        If LoadComp = False Then Exit Sub
         Select Case g
             Case Vision.Contour.ContoursChangedAction.PointChanged
-                KI6vCW0W0V = True
+                PointsChanged = True
         End Select
 
     End Sub
@@ -60,8 +60,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Move)
                 g = ede
                 c(0) = New PointContour()
-                c(0).X = (g.X + jz.X) * mNLvPo61kM
-                c(0).Y = (g.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (g.X + jz.X) * PanelScale
+                c(0).Y = (g.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 ' Offsets step by 2 between .L writes, so each value keeps two register slots. In
                 ' every branch the type code at OperationAddr is written after the values.
@@ -76,8 +76,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Start)
                 h = ede
                 f(0) = New PointContour()
-                f(0).X = (h.X + jz.X) * mNLvPo61kM
-                f(0).Y = (h.Y + jz.Y) * mNLvPo61kM
+                f(0).X = (h.X + jz.X) * PanelScale
+                f(0).Y = (h.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(f(0))
                 PLC.DT(OperationAddr + 1).L = CInt(h.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(h.Y * 100)
@@ -88,8 +88,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Line)
                 m = ede
                 c(0) = New PointContour()
-                c(0).X = (m.X + jz.X) * mNLvPo61kM
-                c(0).Y = (m.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (m.X + jz.X) * PanelScale
+                c(0).Y = (m.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(m.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(m.Y * 100)
@@ -100,12 +100,12 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_GroupLine)
                 n = ede
                 c(0) = New PointContour()
-                c(0).X = (n.START_X + jz.X) * mNLvPo61kM
-                c(0).Y = (n.START_Y + jz.Y) * mNLvPo61kM
+                c(0).X = (n.START_X + jz.X) * PanelScale
+                c(0).Y = (n.START_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 c(1) = New PointContour()
-                c(1).X = (n.END_X + jz.X) * mNLvPo61kM
-                c(1).Y = (n.END_Y + jz.Y) * mNLvPo61kM
+                c(1).X = (n.END_X + jz.X) * PanelScale
+                c(1).Y = (n.END_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(1))
                 PLC.DT(OperationAddr + 1).L = CInt(n.START_X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(n.START_Y * 100)
@@ -119,8 +119,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Dot)
                 o = ede
                 c(0) = New PointContour()
-                c(0).X = (o.X + jz.X) * mNLvPo61kM
-                c(0).Y = (o.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (o.X + jz.X) * PanelScale
+                c(0).Y = (o.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(o.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(o.Y * 100)
@@ -131,12 +131,12 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Arc_Pass)
                 r = ede
                 c(0) = New PointContour()
-                c(0).X = (r.Pass_X + jz.X) * mNLvPo61kM
-                c(0).Y = (r.Pass_Y + jz.Y) * mNLvPo61kM
+                c(0).X = (r.Pass_X + jz.X) * PanelScale
+                c(0).Y = (r.Pass_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 c(1) = New PointContour()
-                c(1).X = (r.End_X + jz.X) * mNLvPo61kM
-                c(1).Y = (r.End_Y + jz.Y) * mNLvPo61kM
+                c(1).X = (r.End_X + jz.X) * PanelScale
+                c(1).Y = (r.End_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(1))
                 PLC.DT(OperationAddr + 1).L = CInt(r.Pass_X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(r.Pass_Y * 100)
@@ -152,12 +152,12 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Arc_Cen)
                 s = ede
                 c(0) = New PointContour()
-                c(0).X = (s.Cen_X + jz.X) * mNLvPo61kM
-                c(0).Y = (s.Cen_Y + jz.Y) * mNLvPo61kM
+                c(0).X = (s.Cen_X + jz.X) * PanelScale
+                c(0).Y = (s.Cen_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 c(1) = New PointContour()
-                c(1).X = (s.End_X + jz.X) * mNLvPo61kM
-                c(1).Y = (s.End_Y + jz.Y) * mNLvPo61kM
+                c(1).X = (s.End_X + jz.X) * PanelScale
+                c(1).Y = (s.End_Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(1))
                 ' The end point goes to the first register group and the centre to the second, the
                 ' reverse of the marker order above. +11 repeats End_Z.
@@ -173,8 +173,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Curve)
                 t = ede
                 c(0) = New PointContour()
-                c(0).X = (t.X + jz.X) * mNLvPo61kM
-                c(0).Y = (t.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (t.X + jz.X) * PanelScale
+                c(0).Y = (t.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(t.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(t.Y * 100)
@@ -185,8 +185,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Curve_End)
                 u = ede
                 c(0) = New PointContour()
-                c(0).X = (u.X + jz.X) * mNLvPo61kM
-                c(0).Y = (u.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (u.X + jz.X) * PanelScale
+                c(0).Y = (u.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(u.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(u.Y * 100)
@@ -211,8 +211,8 @@ Partial Public Class DJControl
                     a.Y = 0
                 End If
                 c(0) = New PointContour()
-                c(0).X = (a.X + jz.X) * mNLvPo61kM
-                c(0).Y = (a.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (a.X + jz.X) * PanelScale
+                c(0).Y = (a.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 ' Only this first point reaches the registers, with Z 0 and the dot code 7. The
                 ' inner and outer points below are shown on the image only.
@@ -233,8 +233,8 @@ Partial Public Class DJControl
                     a.Y = 0
                 End If
                 c(1) = New PointContour()
-                c(1).X = (a.X + jz.X) * mNLvPo61kM
-                c(1).Y = (a.Y + jz.Y) * mNLvPo61kM
+                c(1).X = (a.X + jz.X) * PanelScale
+                c(1).Y = (a.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(1))
 
                 radius = v.OuterRadius
@@ -247,8 +247,8 @@ Partial Public Class DJControl
                     a.Y = 0
                 End If
                 c(2) = New PointContour()
-                c(2).X = (a.X + jz.X) * mNLvPo61kM
-                c(2).Y = (a.Y + jz.Y) * mNLvPo61kM
+                c(2).X = (a.X + jz.X) * PanelScale
+                c(2).Y = (a.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(2))
 
             Case TypeOf e Is Dispensing.DJ_Vision
@@ -256,8 +256,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Vision)
                 w = ede
                 c(0) = New PointContour()
-                c(0).X = (w.X + jz.X) * mNLvPo61kM
-                c(0).Y = (w.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (w.X + jz.X) * PanelScale
+                c(0).Y = (w.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(w.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(w.Y * 100)
@@ -269,8 +269,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_AOI)
                 x = ede
                 c(0) = New PointContour()
-                c(0).X = (x.X + jz.X) * mNLvPo61kM
-                c(0).Y = (x.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (x.X + jz.X) * PanelScale
+                c(0).Y = (x.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(x.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(x.Y * 100)
@@ -281,8 +281,8 @@ Partial Public Class DJControl
                 Dim ede = CType(e, Dispensing.DJ_Altimetry)
                 y = ede
                 c(0) = New PointContour()
-                c(0).X = (y.X + jz.X) * mNLvPo61kM
-                c(0).Y = (y.Y + jz.Y) * mNLvPo61kM
+                c(0).X = (y.X + jz.X) * PanelScale
+                c(0).Y = (y.Y + jz.Y) * PanelScale
                 ImageViewer1.Roi.Add(c(0))
                 PLC.DT(OperationAddr + 1).L = CInt(y.X * 100)
                 PLC.DT(OperationAddr + 3).L = CInt(y.Y * 100)
