@@ -22,8 +22,7 @@ Partial Public Class CalibrationForm
 
 
     Private Async Sub CollectionData_Click(sender As Object, e As EventArgs) Handles CollectionData.Click
-        Dim job As RobotCaliJob = Nothing
-        job = New RobotCaliJob(job)
+        Dim job As New RobotCaliJob(Nothing)
         job.CaliForm = Me
         ' Twelve elements are needed because Run formats PointX and PointY for indices 0 to 11.
         job.PointX = New Double(11) {}
@@ -43,7 +42,7 @@ Partial Public Class CalibrationForm
         SetControlsEnabled(False)
 
         TabControl2.SelectedIndex = 2
-        RobotCaliTask = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
+        RobotCaliTask = Task.Run(Of Boolean)(AddressOf job.Run)
         ' After Await, the code resumes on the UI thread, so the tree colors and controls can be
         ' changed directly.
         Try
@@ -66,8 +65,7 @@ Partial Public Class CalibrationForm
     End Sub
 
     Private Async Sub CameraCalibration_Click(sender As Object, e As EventArgs) Handles CameraCalibration.Click
-        Dim job As CameraCaliJob = Nothing
-        job = New CameraCaliJob(job)
+        Dim job As New CameraCaliJob(Nothing)
         job.CaliForm = Me
 
         If TreeView1.Nodes(0).Nodes.Count = 0 Then
@@ -77,7 +75,7 @@ Partial Public Class CalibrationForm
         SetControlsEnabled(False)
 
         TabControl2.SelectedIndex = 0
-        CameraCaliTask = Task.Run(Of Boolean)(New Func(Of Boolean)(AddressOf job.Run))
+        CameraCaliTask = Task.Run(Of Boolean)(AddressOf job.Run)
         Try
             Await CameraCaliTask
         Catch
@@ -364,13 +362,13 @@ Partial Public Class CalibrationForm
 
             ' The event watches the sensor's own bit, at the address taken from
             ' AltimeterInput.Actual_Addr, with Invert set, and its output stops only the Z axis.
-            EventObj.InputFunction = CType(1, WMX3ApiCLR.EventControl.EventInputFunction)
-            EventObj.Input_IOBit.IOSourceType = CType(0, WMX3ApiCLR.IOSourceType)
+            EventObj.InputFunction = WMX3ApiCLR.EventControl.EventInputFunction.IOBit
+            EventObj.Input_IOBit.IOSourceType = WMX3ApiCLR.IOSourceType.Input
             EventObj.Input_IOBit.Invert = 1
             EventObj.Input_IOBit.ByteAddress = CaliForm.AltimeterInput.Actual_Addr.CH
             EventObj.Input_IOBit.BitAddress = CaliForm.AltimeterInput.Actual_Addr.No
 
-            EventObj.OutputFunction = CType(4, WMX3ApiCLR.EventControl.EventOutputFunction)
+            EventObj.OutputFunction = WMX3ApiCLR.EventControl.EventOutputFunction.StopSingleAxis
             EventObj.Output_StopSingleAxis.Axis = CaliForm.AxisZ.Num
             ' SingleShot and DisableAfterActivate make the event fire once, so it cannot stop a
             ' later Z move. ClearAllEvent above removes any event left from an earlier probe.
@@ -481,8 +479,7 @@ Partial Public Class CalibrationForm
         End Sub
 
         Public Function Run() As Boolean
-            Dim view As RobotCaliView = Nothing
-            view = New RobotCaliView(view)
+            Dim view As New RobotCaliView(Nothing)
             view.Job = Me
             'X、Y、Z、U、V
             Dim Range_A() As Double = {Convert.ToInt32(CaliForm.AxisA_Min.Value), Convert.ToInt32(CaliForm.AxisA_Max.Value)}
@@ -620,8 +617,7 @@ Partial Public Class CalibrationForm
         End Sub
 
         Public Function Run() As Boolean
-            Dim view As CameraCaliView = Nothing
-            view = New CameraCaliView(view)
+            Dim view As New CameraCaliView(Nothing)
             view.Job = Me
             view.Positions = New List(Of PositionArray)
 
