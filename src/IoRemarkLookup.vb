@@ -20,8 +20,9 @@ Partial Public Class IoRemarkLookup
             .E_CN = E_CN,
             .E_EN = E_EN
         }
-        ' Waits for the insert, so the row is stored (or the error is raised) before Add returns.
-        _repository.InsertAsync(row, Nothing).Wait()
+        ' Base_db.Add waits for the insert, so the row is stored (or the error is raised) before
+        ' Add returns.
+        MyBase.Add(row)
     End Sub
 End Class
 End Namespace
