@@ -336,10 +336,6 @@ Partial Public Class CalibrationForm
         Public Function Run() As Boolean
             Dim EventObj As New WMX3ApiCLR.EventControl.Event
 
-            ' Trig_Pos is read again after any retract to 0, so the travel measured at the end
-            ' counts from where the probe stroke starts.
-            Dim Trig_Pos As Double = CaliForm.AxisZ.Position
-
             If CaliForm.AxesReady() = False Then
                 Return False
             End If
@@ -385,8 +381,9 @@ Partial Public Class CalibrationForm
 
 
             ' This is a relative move of Distance at velocity 1. It starts only after SetEvent, so
-            ' the stop is armed for the whole probe stroke.
-            Trig_Pos = CaliForm.AxisZ.Position
+            ' the stop is armed for the whole probe stroke. Trig_Pos is read after any retract to 0,
+            ' so the travel measured at the end counts from where the probe stroke starts.
+            Dim Trig_Pos As Double = CaliForm.AxisZ.Position
             CaliForm.PMove(CaliForm.AxisZ, 1, Distance, CaliForm.AxisZ.Acc, Module1.Posi_Mode.相对)
 
             While (CaliForm.AxisZ.INP = False OrElse CaliForm.AxisZ.Err或硬限位触发)
