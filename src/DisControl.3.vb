@@ -62,29 +62,18 @@ Partial Public Class DisControl
                                 ' 100 = 3 with remainder 50 > 30, so there are 4 bands above the
                                 ' chips. If CInt(DotMaxWidth * 100) is 0, the division throws
                                 ' DivideByZeroException and the Catch at the end reports it.
-                                If Panle.IC_Y(0) > DefaultValue.DotMaxWidth Then
-                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
-                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
-                                        Count += 1
-                                    End If
-                                    ' The chip row takes IC_Count + 1 entries: one from each panel
-                                    ' margin to the nearest chip, and one in every gap between
-                                    ' neighbouring chips. Point is the index of the first band
-                                    ' below the chips. Continuing the example with IC_Count = 2: 4
-                                    ' + 3 = 7, so Point = 7.
-                                    Count += (Panle.IC_Count + 1)
-                                    Point = Count
-                                Else
-                                    ' When IC_Y(0) is not above DotMaxWidth, the same rule gives
-                                    ' at most one band above the chips, and IC_Count + 1 entries
-                                    ' follow for the chip row.
-                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
-                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
-                                        Count += 1
-                                    End If
-                                    Count += (Panle.IC_Count + 1)
-                                    Point = Count
+                                Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
+                                If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
+                                    Count += 1
                                 End If
+                                ' The chip row takes IC_Count + 1 entries: one from each panel
+                                ' margin to the nearest chip, and one in every gap between
+                                ' neighbouring chips. Point is the index of the first band
+                                ' below the chips. Continuing the example with IC_Count = 2: 4
+                                ' + 3 = 7, so Point = 7. When IC_Y(0) is not above DotMaxWidth, the
+                                ' same rule gives at most one band above the chips.
+                                Count += (Panle.IC_Count + 1)
+                                Point = Count
 
                                 ' The lower region is ITO_U minus the bottom of chip 0 (IC_Y(0) +
                                 ' IC_Height(0)). Only chip 0 sets this height, and the same
@@ -708,21 +697,12 @@ Partial Public Class DisControl
                             ' together.
                             If Panle.IC_Count > 0 Then
 
-                                If Panle.IC_Y(0) > DefaultValue.DotMaxWidth Then
-                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
-                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
-                                        Count += 1
-                                    End If
-                                    Count += (Panle.IC_Count + 1)
-                                    Point = Count
-                                Else
-                                    Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
-                                    If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
-                                        Count += 1
-                                    End If
-                                    Count += (Panle.IC_Count + 1)
-                                    Point = Count
+                                Count += CInt(Panle.IC_Y(0) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
+                                If CInt(Panle.IC_Y(0) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > (DefaultValue.DotMaxWidthFailover * 100) Then
+                                    Count += 1
                                 End If
+                                Count += (Panle.IC_Count + 1)
+                                Point = Count
 
                                 Count += CInt((Panle.ITO_U - Panle.IC_Y(0) - Panle.IC_Height(0)) * 100) \ CInt(DefaultValue.DotMaxWidth * 100)
                                 If CInt((Panle.ITO_U - Panle.IC_Y(0) - Panle.IC_Height(0)) * 100) Mod CInt(DefaultValue.DotMaxWidth * 100) > CInt(DefaultValue.DotMaxWidthFailover * 100) Then
