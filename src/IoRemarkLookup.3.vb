@@ -38,11 +38,11 @@ Partial Public Class IoRemarkLookup
                                 ' when Remarks or Explain is empty.
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                ' When no row exists, the English text goes into the fourth and
-                                ' fifth Add arguments, and the third and sixth get empty strings.
-                                ' Any change to Add's parameter order must be matched here and in
+                                ' When no row exists, the English text goes into Add's R_EN and
+                                ' E_EN arguments, and the Chinese ones get empty strings. Any
+                                ' change to Add's parameter order must be matched here and in
                                 ' every branch below.
-                                Add(Addr, Bit_Type.X.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.X.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -51,10 +51,9 @@ Partial Public Class IoRemarkLookup
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
                                 ' For Chinese, or any other non-English setting, the text goes
-                                ' into the third and fourth Add arguments, and the fifth and sixth
-                                ' get empty strings. This is one position earlier than in the
-                                ' English call above.
-                                Add(Addr, Bit_Type.X.ToString, Remarks, Explain, "", "")
+                                ' into Add's R_CN and E_CN arguments, and the English ones get
+                                ' empty strings.
+                                Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -69,7 +68,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -77,7 +76,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -92,7 +91,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -100,7 +99,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -115,7 +114,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -123,7 +122,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -138,7 +137,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -146,7 +145,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -161,7 +160,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -169,7 +168,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -184,7 +183,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.DT.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.DT.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -192,7 +191,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.DT.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.DT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -207,7 +206,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.LW.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.LW.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -215,7 +214,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.LW.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.LW.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -233,7 +232,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.T.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.T.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -241,7 +240,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.T.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.T.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -258,7 +257,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_EN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.CT.ToString, "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.CT.ToString, "", Remarks, "", Explain)
                             End If
                         Case Else
                             If rows.Count > 0 Then
@@ -266,7 +265,7 @@ Partial Public Class IoRemarkLookup
                                 rows(0).E_CN = Explain
                                 _repository.UpdateAsync(rows.Item(0), Nothing).Wait()
                             Else
-                                Add(Addr, Bit_Type.CT.ToString, Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.CT.ToString, Remarks, "", Explain, "")
                             End If
                     End Select
 

@@ -178,6 +178,20 @@ Public Class IOMonitorTests
     End Sub
 
     <Fact>
+    Public Sub WordRemarkForANewAddress_IsStoredAsRemarkAndExplanation_InEitherLanguage()
+        Dim Db As New IoRemarkLookup("ＩＯ备注", 1)
+        Db.Update(Data_Type.InputWord, 5, "送料就绪", "料到位")
+        Language.SysLanguage = Language.LanguageEnum.英文
+        Db.Update(Data_Type.InputWord, 6, "Feeder ready", "Part at the stop")
+        Assert.Equal("Feeder ready", Db.Remarks(Bit_Type.X, 6))
+        Assert.Equal("Part at the stop", Db.Explain(Bit_Type.X, 6))
+        Language.SysLanguage = Language.LanguageEnum.中文
+        Assert.Equal("送料就绪", Db.Remarks(Bit_Type.X, 5))
+        Assert.Equal("料到位", Db.Explain(Bit_Type.X, 5))
+        Db._repository.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RemarkEditedByMiddleClickOnAWord_ShowsInTheRegisterView()
         Dim F As IOForm = OpenMonitor()
         PlcController.User = _User.管理员
