@@ -37,10 +37,9 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                ' The argument order for Add differs between the English and
-                                ' other-language branches. Keep each call as it is when changing
-                                ' the text fields.
-                                Add(Addr, Bit_Type.X.ToString(), "", Remarks, Explain, "")
+                                ' Add takes R_CN, R_EN, E_CN, E_EN in that order, so English
+                                ' text goes into the second and fourth of them.
+                                Add(Addr, Bit_Type.X.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -48,7 +47,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.X.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.X.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -64,7 +63,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.Y.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.Y.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -72,7 +71,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.Y.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.Y.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -86,7 +85,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.R.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.R.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -94,7 +93,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.R.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.R.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -108,7 +107,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.HR.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.HR.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -116,7 +115,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.HR.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.HR.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -130,7 +129,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.S.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.S.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -138,7 +137,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.S.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.S.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -152,7 +151,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.L.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.L.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -160,7 +159,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.L.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.L.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -174,7 +173,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.DT.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.DT.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -182,7 +181,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.DT.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.DT.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -196,7 +195,7 @@ Partial Public Class IoBase_db
                                 list(0).E_EN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.LW.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.LW.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -204,7 +203,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.LW.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.LW.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 
@@ -225,7 +224,7 @@ Partial Public Class IoBase_db
                             Else
                                 ' New timer rows are also stored as "T", which keeps them matching
                                 ' the lookup above.
-                                Add(Addr, Bit_Type.T.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.T.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -233,7 +232,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.T.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.T.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
                 ' The three counter bit types share one row in the same way the timer types do.
@@ -250,7 +249,7 @@ Partial Public Class IoBase_db
                             Else
                                 ' New counter rows are stored as "CT", which keeps them matching
                                 ' the lookup above.
-                                Add(Addr, Bit_Type.CT.ToString(), "", Remarks, Explain, "")
+                                Add(Addr, Bit_Type.CT.ToString(), "", Remarks, "", Explain)
                             End If
                         Case Else
                             If (list.Count > 0) Then
@@ -258,7 +257,7 @@ Partial Public Class IoBase_db
                                 list(0).E_CN = Explain
                                 _repository.UpdateAsync(list(0)).Wait()
                             Else
-                                Add(Addr, Bit_Type.CT.ToString(), Remarks, Explain, "", "")
+                                Add(Addr, Bit_Type.CT.ToString(), Remarks, "", Explain, "")
                             End If
                     End Select
 

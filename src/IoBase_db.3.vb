@@ -37,18 +37,16 @@ Partial Public Class IoBase_db
                             ' A new row is given the Bit_Type name, the same name that
                             ' the lookup above matched on. Fields for the other language start
                             ' empty.
-                            Add(Addr, Bit_Type.X.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.X.ToString, "", Remarks, "", Explain)
                         End If
                     Else
-                        ' Same update-or-add as the English branch, aimed at the _CN fields. The
-                        ' Add call puts Remarks and Explain in different argument positions than
-                        ' the English call does.
+                        ' Same update-or-add as the English branch, aimed at the _CN fields.
                         If m_Io_row.Count > 0 Then
                             m_Io_row(0).R_CN = Remarks
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.X.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.X.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.WY
@@ -59,7 +57,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.Y.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.Y.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -67,7 +65,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.Y.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.Y.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.WR
@@ -79,7 +77,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.R.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.R.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -87,7 +85,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.R.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.R.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.WHR
@@ -98,7 +96,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.HR.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.HR.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -106,7 +104,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.HR.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.HR.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.WS
@@ -117,7 +115,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.S.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.S.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -125,7 +123,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.S.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.S.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.WL
@@ -136,7 +134,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.L.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.L.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -144,7 +142,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.L.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.L.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.DT
@@ -155,7 +153,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.DT.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.DT.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -163,7 +161,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.DT.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.DT.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 Case Data_Type.LW
@@ -174,7 +172,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.LW.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.LW.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -182,7 +180,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.LW.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.LW.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 ' All three timer value kinds share one record, stored under the T type. A remark
@@ -196,7 +194,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.T.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.T.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -204,7 +202,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.T.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.T.ToString, Remarks, "", Explain, "")
                         End If
                     End If
                 ' Both counter value kinds share the record stored under the CT type. Saving one
@@ -217,7 +215,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_EN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.CT.ToString, "", Remarks, Explain, "")
+                            Add(Addr, Bit_Type.CT.ToString, "", Remarks, "", Explain)
                         End If
                     Else
                         If m_Io_row.Count > 0 Then
@@ -225,7 +223,7 @@ Partial Public Class IoBase_db
                             m_Io_row(0).E_CN = Explain
                             _repository.UpdateAsync(m_Io_row(0)).Wait()
                         Else
-                            Add(Addr, Bit_Type.CT.ToString, Remarks, Explain, "", "")
+                            Add(Addr, Bit_Type.CT.ToString, Remarks, "", Explain, "")
                         End If
                     End If
             End Select
