@@ -152,9 +152,10 @@ Partial Public Class IoBase_db
                         Return ""
                     End If
                 Case Bit_Type.Axis_JOG_P, Bit_Type.Axis_JOG_N
-                    ' Jog names come from a settings file, not the table. Int drops the fraction,
-                    ' so address 2.7 builds the same key as 2.
-                    Return GetINI(JOG_INI_URL & Int(adrs), "name", "", jog_ini_url)
+                    ' Jog names come from a settings file, not the table: section "Axis" plus the
+                    ' address, as the word lookup reads an axis name. Int drops the fraction, so
+                    ' address 2.7 reads the same section as 2.
+                    Return GetINI("Axis" & Int(adrs), "name", "", jog_ini_url)
                 ' Types with no table or file entry have no description.
                 Case Else
                     Return ""
