@@ -270,9 +270,7 @@ Partial Public Class CalibrationForm
                         writer.Write(CType(ArrayIns(3).Remove(0, 2), Double))
                         writer.Write(CType(ArrayIns(4).Remove(0, 2), Double))
                     Next
-                    ' The writer is flushed inside the Try because the Finally closes the
-                    ' FileStream before the BufferedStream. Bytes still in the buffer at that
-                    ' point could no longer reach the file.
+                    ' The writer is flushed inside the Try, so a failed write shows in the Catch.
                     writer.Flush()
 
                 End If
@@ -281,6 +279,10 @@ Partial Public Class CalibrationForm
             Finally
                 .Dispose()
                 If fileStream IsNot Nothing Then
+                    ' The Finally closes the FileStream before the BufferedStream, so bytes still
+                    ' in the buffer after an error go to the file first; closing the
+                    ' BufferedStream would otherwise write them into a closed file.
+                    If writer IsNot Nothing Then writer.Flush()
                     fileStream.Flush()
                     fileStream.Close()
                     fileStream.Dispose()
