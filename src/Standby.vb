@@ -99,7 +99,8 @@ Public Class Standby
             Draw_line(Up, down, g)
 
         Catch ex As Exception
-            Draw_line(Up, down, g)
+            ' A record that cannot be drawn is drawn as a day with no record.
+            Draw_line("0,0", "0,0", g)
         End Try
 
 

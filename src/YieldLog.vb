@@ -53,7 +53,8 @@ Public Class YieldLog
             If RecordRow_ADY_db.Count > 0 Then DateADY = RecordRow_ADY_db(0).Data
             UpdataG(DateP, DateADY, g)
         Catch ex As Exception
-            UpdataG(DateP, DateADY, g)
+            ' A record that cannot be drawn is drawn as a day with no record.
+            UpdataG("0", "0", g)
         End Try
     End Sub
     Private Sub UpdataG(DateP As String, DateADY As String, g As System.Drawing.Graphics)
